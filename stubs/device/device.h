@@ -14,4 +14,21 @@ int device_read_line(const char *name, char *buf, size_t size);
 int device_next_line(FILE *f, char *buf, size_t size);
 /* A CE path (backslashes) as this machine's path (slashes). */
 void device_path(const char *ce, char *out, size_t size);
+
+/* A tag in the UHF field, from DEVICE_DIR/tags.txt: one tag a line, fields apart by spaces,
+ * all hex: EPC [TID [USER [ACCESS [KILL]]]]; "-" leaves a bank empty, passwords default to
+ * 00000000. */
+typedef struct {
+    unsigned char epc[64], tid[64], user[256];
+    int epc_len, tid_len, user_len;
+    uint32_t access, kill;
+} device_tag;
+/* Reads up to max tags from DEVICE_DIR/tags.txt; returns how many. */
+int device_tags(device_tag *tags, int max);
+/* Parses hex digits (dashes and spaces skipped) into out; returns the byte count. */
+int device_hex(const char *text, unsigned char *out, int max);
+
+/* The barcode on line index (0 first) of DEVICE_DIR/barcodes.txt: one a line, the type's
+ * name, a space, the data. Returns 0 past the last line. */
+int device_barcode(int index, char *type, size_t type_size, char *data, size_t data_size);
 #endif
