@@ -419,7 +419,7 @@ namespace BluetoothNet
         #region UUID Method
 
         /// <summary>
-        /// Fill the UUID in managed code only, most significant byte first.
+        /// These only fill the UUID they are given, most significant byte first; no native call.
         /// </summary>
         public void ASSIGN_UUID_16(ref UUID_16_t uuid, byte b0, byte b1)
         {

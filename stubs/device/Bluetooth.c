@@ -13,7 +13,9 @@
  * Without a local line the adapter is "Handheld", 00:1B:00:00:00:01, class 100114.
  * The stack keeps in memory: open or not, the connections made (ID, address, COM port,
  * attributes, RFCOMM port, connected or not) and the devices it was told to forget (then
- * no longer paired). */
+ * no longer paired). Device find with attribute 0x8000 lists paired devices only, with
+ * device type serial only those offering a serial-profile service; service find lists the
+ * services of the address whose UUID matches one queried (a 16-bit UUID on the base UUID). */
 #include "device.h"
 
 #define BT_OK 1
@@ -107,6 +109,7 @@ static int bt_item_at(int index, bt_item *it)
         sscanf(line, "%15s %31s %n", it->kind, addr, &n);
         parse_addr(addr, &it->addr);
         const char *rest = line + n;
+        n = 0;
         if (!strcmp(it->kind, "local")) {
             sscanf(rest, "%63s %n", a, &n);
             parse_class(a, it->cls);
