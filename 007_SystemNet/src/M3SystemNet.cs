@@ -107,7 +107,26 @@ namespace SystemNet
         DEVICE_M3ORANGEPLUS_CE,
         DEVICE_M3BLACK, // M3BlackGlass
         DEVICE_M3UL10_CE,   // For 3N
-        DEVICE_M3BLACK_CE
+        DEVICE_M3BLACK_CE,
+        MODEL_MC3190Z_AIRIFLEX,
+        MODEL_MC32N0_AIRIFLEX,
+        MODEL_MC75A,
+        MODEL_MC45_9MM,
+        MODEL_MC3190_AIRIFLEX,
+        MODEL_MC67_AIRIFLEX_MSP,
+        MODEL_MC67_NA_AIRIFLEX,
+        MODEL_MC67_NA_AIRIFLEX_MSP,
+        MODEL_H20,
+        MODEL_H27,
+        MODEL_H30,
+        MODEL_H12,
+        MODEL_H11F10,
+        MODEL_H40,
+        MODEL_H50,
+        MODEL_H70,
+        MODEL_POS6102_MOBILE,
+        MODEL_POS6102C,
+        MODEL_POS6302
     };
   
     /// <summary>
