@@ -197,9 +197,9 @@ namespace SystemTestNet
             // 
             // BTN_CLOSE
             //
-            this.BTN_CLOSE.Location = new System.Drawing.Point(8, 274);
+            this.BTN_CLOSE.Location = new System.Drawing.Point(8, 262);
             this.BTN_CLOSE.Name = "BTN_CLOSE";
-            this.BTN_CLOSE.Size = new System.Drawing.Size(218, 20);
+            this.BTN_CLOSE.Size = new System.Drawing.Size(218, 24);
             this.BTN_CLOSE.TabIndex = 8;
             this.BTN_CLOSE.Text = "Close";
             this.BTN_CLOSE.Click += new System.EventHandler(this.BTN_CLOSE_Click);

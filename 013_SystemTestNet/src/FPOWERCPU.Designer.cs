@@ -142,9 +142,9 @@ namespace SystemTestNet
             // OK
             // 
             this.OK.BackColor = System.Drawing.Color.FromArgb(((int)(((byte)(224)))), ((int)(((byte)(224)))), ((int)(((byte)(224)))));
-            this.OK.Location = new System.Drawing.Point(38, 232);
+            this.OK.Location = new System.Drawing.Point(38, 228);
             this.OK.Name = "OK";
-            this.OK.Size = new System.Drawing.Size(72, 20);
+            this.OK.Size = new System.Drawing.Size(72, 24);
             this.OK.TabIndex = 16;
             this.OK.Text = "Ok";
             this.OK.Click += new System.EventHandler(this.OK_Click);
@@ -152,9 +152,9 @@ namespace SystemTestNet
             // CANCEL
             // 
             this.CANCEL.BackColor = System.Drawing.Color.FromArgb(((int)(((byte)(224)))), ((int)(((byte)(224)))), ((int)(((byte)(224)))));
-            this.CANCEL.Location = new System.Drawing.Point(128, 232);
+            this.CANCEL.Location = new System.Drawing.Point(128, 228);
             this.CANCEL.Name = "CANCEL";
-            this.CANCEL.Size = new System.Drawing.Size(72, 20);
+            this.CANCEL.Size = new System.Drawing.Size(72, 24);
             this.CANCEL.TabIndex = 17;
             this.CANCEL.Text = "Cancel";
             this.CANCEL.Click += new System.EventHandler(this.CANCEL_Click);
