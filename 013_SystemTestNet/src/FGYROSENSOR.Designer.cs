@@ -115,7 +115,7 @@ namespace SystemTestNet
             this.CB_MotionSleepOnPrevent.Size = new System.Drawing.Size(190, 22);
             this.CB_MotionSleepOnPrevent.TabIndex = 1;
             this.CB_MotionSleepOnPrevent.Text = "Keep Screen ";
-            this.CB_MotionSleepOnPrevent.CheckStateChanged += new System.EventHandler(this.CB_MotionSleepOnPrevent_CheckStateChanged);
+            this.CB_MotionSleepOnPrevent.CheckedChanged += new System.EventHandler(this.CB_MotionSleepOnPrevent_CheckStateChanged);
             // 
             // CB_MotionSleepOn
             // 
@@ -124,7 +124,7 @@ namespace SystemTestNet
             this.CB_MotionSleepOn.Size = new System.Drawing.Size(187, 20);
             this.CB_MotionSleepOn.TabIndex = 0;
             this.CB_MotionSleepOn.Text = "Turn off screen ";
-            this.CB_MotionSleepOn.CheckStateChanged += new System.EventHandler(this.CB_MotionSleepOn_CheckStateChanged);
+            this.CB_MotionSleepOn.CheckedChanged += new System.EventHandler(this.CB_MotionSleepOn_CheckStateChanged);
             // 
             // CB_DisplayRotate
             // 
@@ -161,7 +161,7 @@ namespace SystemTestNet
             this.CB_MotionDisplayOff.Size = new System.Drawing.Size(204, 22);
             this.CB_MotionDisplayOff.TabIndex = 10;
             this.CB_MotionDisplayOff.Text = "Turn off backlight";
-            this.CB_MotionDisplayOff.CheckStateChanged += new System.EventHandler(this.CB_MotionDisplayOff_CheckStateChanged);
+            this.CB_MotionDisplayOff.CheckedChanged += new System.EventHandler(this.CB_MotionDisplayOff_CheckStateChanged);
             // 
             // panel1
             // 
