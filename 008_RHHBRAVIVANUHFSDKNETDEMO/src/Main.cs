@@ -801,6 +801,7 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			this.buttonLockScan.Size = new System.Drawing.Size(72, 20);
 			this.buttonLockScan.TabIndex = 2;
 			this.buttonLockScan.Text = "Scan";
+			this.buttonLockScan.Click += new System.EventHandler(this.buttonRWScan_Click);
 			// 
 			// comboLockCardID
 			// 
@@ -1098,7 +1099,8 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 
 		private void buttonRWScan_Click(object sender, System.EventArgs e)
 		{
-			comboRWCardID.Items.Clear();
+			ComboBox comboCardID = (sender == buttonLockScan) ? comboLockCardID : comboRWCardID;
+			comboCardID.Items.Clear();
 
 			IntPtr hReader;
 			byte[] byData;
@@ -1116,15 +1118,15 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 
 				for (uint i = 0; i < byData[0]; i++)
 				{
-					comboRWCardID.Items.Add( BitConverter.ToString( byData, nPos + 1, byData[nPos] ) );
+					comboCardID.Items.Add( BitConverter.ToString( byData, nPos + 1, byData[nPos] ) );
 					nPos += byData[nPos] + 1;
 				}
 
 				// Selecting the first ID lets the Read, Write and Kill guards pass without the
 				// user picking one.
-				if (comboRWCardID.Items.Count > 0)
+				if (comboCardID.Items.Count > 0)
 				{
-					comboRWCardID.SelectedIndex = 0;
+					comboCardID.SelectedIndex = 0;
 				}
 			}
 			Main.CloseReader( hReader );
