@@ -9,11 +9,14 @@
  * Banks: 0 reserved (kill password, then access password, 4 bytes each), 1 EPC (the EPC
  * bytes), 2 TID, 3 USER; addresses count bytes. A tag seen once keeps, for the life of the
  * process, what was written to it, its locks and whether it was killed (a killed tag leaves
- * the field). The right access password (or 00000000 when the tag has one) opens every bank;
- * with 00000000 on a tag that has a password, the reserved bank is closed and only banks
- * locked writable or always writable take writes. Kill needs the tag's kill password, which
- * must not be 00000000. Lock needs the access password; a permanent lock (always writable,
- * always not writable) can not be changed. */
+ * the field). The TID bank starts locked not writable. The tag's access password opens every
+ * bank; 00000000 on a tag that has another one opens no reserved bank and writes only banks
+ * locked writable or always writable; any other password fails. Kill needs the tag's kill
+ * password, which must not be 00000000. Lock needs the access password; a permanent lock
+ * (always writable, always not writable) can not be changed.
+ * Errors: ER_NO_TAG (tag not in the field), ER_EXEC_CMD (password, lock), ER_ADDRESS (past
+ * the bank's end), ER_SIZE (payload size), ER_INVALID_DATA (value out of range),
+ * ER_FEATURE (unknown feature), ER_MORE_DATA (reply larger than the buffer). */
 #include "device.h"
 
 enum { ER_OK = 0x00, ER_INVALID_POINTER = 0x02, ER_FEATURE = 0x03, ER_INVALID_DATA = 0x0B,
@@ -75,6 +78,7 @@ static int field(tag **out, int max)
             memcpy(g->bank[1], t[i].epc, g->len[1] = t[i].epc_len);
             memcpy(g->bank[2], t[i].tid, g->len[2] = t[i].tid_len);
             memcpy(g->bank[3], t[i].user, g->len[3] = t[i].user_len);
+            g->lock[2] = LOCK_NOT_WRITABLE; /* the maker locks the TID for good */
         }
         if (g && !g->killed) out[count++] = g;
     }
