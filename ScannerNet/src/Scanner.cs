@@ -49,6 +49,66 @@ namespace ScannerNet
         [DllImport("Scanner.dll")]
         private static extern bool SCAN_GetCODE39(out CODE39_PARAMS pCode39);
 
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_SetUPCA(ref UPCA_PARAMS pUpca);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_GetUPCA(out UPCA_PARAMS pUpca);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_SetUPCE(ref UPCE_PARAMS pUpce);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_GetUPCE(out UPCE_PARAMS pUpce);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_SetEAN13(ref EAN13_PARAMS pEan13);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_GetEAN13(out EAN13_PARAMS pEan13);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_SetEAN8(ref EAN8_PARAMS pEan8);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_GetEAN8(out EAN8_PARAMS pEan8);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_SetCODE128(ref CODE128_PARAMS pCode128);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_GetCODE128(out CODE128_PARAMS pCode128);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_SetCODE93(ref CODE93_PARAMS pCode93);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_GetCODE93(out CODE93_PARAMS pCode93);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_SetCODE11(ref CODE11_PARAMS pCode11);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_GetCODE11(out CODE11_PARAMS pCode11);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_SetCODABAR(ref CODABAR_PARAMS pCodabar);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_GetCODABAR(out CODABAR_PARAMS pCodabar);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_SetGS1(ref GS1_PARAMS pGs1);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_GetGS1(out GS1_PARAMS pGs1);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_SetTELEPEN(ref TELEPEN_PARAMS pTelepen);
+
+        [DllImport("Scanner.dll")]
+        private static extern bool SCAN_GetTELEPEN(out TELEPEN_PARAMS pTelepen);
+
         //The scan engine built into the device
         public SCAN_ENGINE_TYPE GetEngineType()
         {
@@ -108,6 +168,86 @@ namespace ScannerNet
         public bool GetCODE39(out CODE39_PARAMS pCode39)
         {
             return SCAN_GetCODE39(out pCode39);
+        }
+        public bool SetUPCA(ref UPCA_PARAMS pUpca)
+        {
+            return SCAN_SetUPCA(ref pUpca);
+        }
+        public bool GetUPCA(out UPCA_PARAMS pUpca)
+        {
+            return SCAN_GetUPCA(out pUpca);
+        }
+        public bool SetUPCE(ref UPCE_PARAMS pUpce)
+        {
+            return SCAN_SetUPCE(ref pUpce);
+        }
+        public bool GetUPCE(out UPCE_PARAMS pUpce)
+        {
+            return SCAN_GetUPCE(out pUpce);
+        }
+        public bool SetEAN13(ref EAN13_PARAMS pEan13)
+        {
+            return SCAN_SetEAN13(ref pEan13);
+        }
+        public bool GetEAN13(out EAN13_PARAMS pEan13)
+        {
+            return SCAN_GetEAN13(out pEan13);
+        }
+        public bool SetEAN8(ref EAN8_PARAMS pEan8)
+        {
+            return SCAN_SetEAN8(ref pEan8);
+        }
+        public bool GetEAN8(out EAN8_PARAMS pEan8)
+        {
+            return SCAN_GetEAN8(out pEan8);
+        }
+        public bool SetCODE128(ref CODE128_PARAMS pCode128)
+        {
+            return SCAN_SetCODE128(ref pCode128);
+        }
+        public bool GetCODE128(out CODE128_PARAMS pCode128)
+        {
+            return SCAN_GetCODE128(out pCode128);
+        }
+        public bool SetCODE93(ref CODE93_PARAMS pCode93)
+        {
+            return SCAN_SetCODE93(ref pCode93);
+        }
+        public bool GetCODE93(out CODE93_PARAMS pCode93)
+        {
+            return SCAN_GetCODE93(out pCode93);
+        }
+        public bool SetCODE11(ref CODE11_PARAMS pCode11)
+        {
+            return SCAN_SetCODE11(ref pCode11);
+        }
+        public bool GetCODE11(out CODE11_PARAMS pCode11)
+        {
+            return SCAN_GetCODE11(out pCode11);
+        }
+        public bool SetCODABAR(ref CODABAR_PARAMS pCodabar)
+        {
+            return SCAN_SetCODABAR(ref pCodabar);
+        }
+        public bool GetCODABAR(out CODABAR_PARAMS pCodabar)
+        {
+            return SCAN_GetCODABAR(out pCodabar);
+        }
+        public bool SetGS1(ref GS1_PARAMS pGs1)
+        {
+            return SCAN_SetGS1(ref pGs1);
+        }
+        public bool GetGS1(out GS1_PARAMS pGs1)
+        {
+            return SCAN_GetGS1(out pGs1);
+        }
+        public bool SetTELEPEN(ref TELEPEN_PARAMS pTelepen)
+        {
+            return SCAN_SetTELEPEN(ref pTelepen);
+        }
+        public bool GetTELEPEN(out TELEPEN_PARAMS pTelepen)
+        {
+            return SCAN_GetTELEPEN(out pTelepen);
         }
     }
 }

@@ -77,4 +77,108 @@ namespace ScannerNet
         public int nMinLen;           // minimum length
         public int nMaxLen;           // maximum length
     };
+
+    /// <summary>
+    /// UPC-A settings for SCAN_SetUPCA/GetUPCA. The layout must match the native struct.
+    /// </summary>
+    public struct UPCA_PARAMS
+    {
+        public bool bEnable;          // enable UPC-A
+        public bool bXNum;            // enable transmission of the number system
+        public bool bXCD;             // enable transmission of the check digit
+        public bool bAddOn;           // Addon(2digit/5digit) on/off
+        public bool bUPCA_AS_EAN13;   // convert UPCA to EAN
+    };
+
+    /// <summary>
+    /// UPC-E settings for SCAN_SetUPCE/GetUPCE. The layout must match the native struct.
+    /// </summary>
+    public struct UPCE_PARAMS
+    {
+        public bool bEnable;          // enable UPC-E
+        public bool bXNum;            // enable transmission of the number system
+        public bool bXCD;             // enable transmission of the check digit
+        public bool bUPCE_AS_UPCA;    // convert UPCE to UPCA
+    };
+
+    /// <summary>
+    /// EAN-13 settings for SCAN_SetEAN13/GetEAN13. The layout must match the native struct.
+    /// </summary>
+    public struct EAN13_PARAMS
+    {
+        public bool bEnable;          // enable EAN-13
+        public bool bXCD;             // enable transmission of the check digit
+        public bool bAddOn;           // enable add-on
+        public bool bISxN;            // enable ISBN , ISMN, ISSN mode
+    };
+
+    /// <summary>
+    /// EAN-8 settings for SCAN_SetEAN8/GetEAN8. The layout must match the native struct.
+    /// </summary>
+    public struct EAN8_PARAMS
+    {
+        public bool bEnable;          // enable EAN-8
+        public bool bXCD;             // enable transmission of the check digit
+        public bool bEAN8_AS_EAN13;   // convert EAN 8 to EAN 13
+    };
+
+    /// <summary>
+    /// Code 128 settings for SCAN_SetCODE128/GetCODE128. The layout must match the native struct.
+    /// </summary>
+    public struct CODE128_PARAMS
+    {
+        public bool bEnable;          // enable Code 128
+        public bool bGs1_128;         // enable if this is a gs1 128 label
+        public bool bIsbt128;         // enable if this is a isbt label
+    };
+
+    /// <summary>
+    /// Code 93 settings for SCAN_SetCODE93/GetCODE93. The layout must match the native struct.
+    /// </summary>
+    public struct CODE93_PARAMS
+    {
+        public bool bEnable;          // enable Code 93
+        public int nMinLen;           // minimum length
+        public int nMaxLen;           // maximum length
+    };
+
+    /// <summary>
+    /// Code 11 settings for SCAN_SetCODE11/GetCODE11. The layout must match the native struct.
+    /// </summary>
+    public struct CODE11_PARAMS
+    {
+        public bool bEnable;          // enable Code 11
+        public bool bCDV;             // enable Code 11 check digit verification
+        public bool bXCD;             // enable transmission of the check digit
+    };
+
+    /// <summary>
+    /// Codabar settings for SCAN_SetCODABAR/GetCODABAR. The layout must match the native struct.
+    /// </summary>
+    public struct CODABAR_PARAMS
+    {
+        public bool bEnable;          // enable Codabar
+        public bool bXSS;             // enable if this is a Codabar ABCD
+        public bool bCDV;             // enable Codabar check digit verification
+        public bool bXCD;             // enable transmission of the check digit
+    };
+
+    /// <summary>
+    /// GS1 DataBar settings for SCAN_SetGS1/GetGS1. The layout must match the native struct.
+    /// </summary>
+    public struct GS1_PARAMS
+    {
+        public bool bEnable;          // enable GS1 Databar
+        public bool bGS1LIM;          // GS1 Databar Limited
+        public bool bGS1EXP;          // GS1 Databar Extended
+    };
+
+    /// <summary>
+    /// Telepen settings for SCAN_SetTELEPEN/GetTELEPEN. The layout must match the native struct.
+    /// </summary>
+    public struct TELEPEN_PARAMS
+    {
+        public bool bEnable;          // enable TELEPEN
+        public bool bNumeric;         // enable NUMERIC the sequence should be numeric
+    };
 }

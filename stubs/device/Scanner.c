@@ -71,3 +71,33 @@ SETTING(CODE25, NULL, { 1, 0, 0, 0, 0, 0, 0, 0, 1, 4, 80 })
 /* nFormat: 0 STANDARD, 1 CODE32, 2 PZN, 3 TRIOPTIC, 4 FULL ASCII. */
 typedef struct { int bEnable, bCDV, bXCD, nFormat, nMinLen, nMaxLen; } CODE39_PARAMS;
 SETTING(CODE39, &decoder.bCODE39, { 1, 0, 0, 0, 2, 60 })
+
+typedef struct { int bEnable, bXNum, bXCD, bAddOn, bUPCA_AS_EAN13; } UPCA_PARAMS;
+SETTING(UPCA, &decoder.bUPCA, { 1, 0, 1, 0, 0 })
+
+typedef struct { int bEnable, bXNum, bXCD, bUPCE_AS_UPCA; } UPCE_PARAMS;
+SETTING(UPCE, &decoder.bUPCE, { 1, 0, 1, 0 })
+
+typedef struct { int bEnable, bXCD, bAddOn, bISxN; } EAN13_PARAMS;
+SETTING(EAN13, &decoder.bEAN13, { 1, 1, 0, 0 })
+
+typedef struct { int bEnable, bXCD, bEAN8_AS_EAN13; } EAN8_PARAMS;
+SETTING(EAN8, &decoder.bEAN8, { 1, 1, 0 })
+
+typedef struct { int bEnable, bGs1_128, bIsbt128; } CODE128_PARAMS;
+SETTING(CODE128, &decoder.bCODE128, { 1, 0, 0 })
+
+typedef struct { int bEnable, nMinLen, nMaxLen; } CODE93_PARAMS;
+SETTING(CODE93, &decoder.bCODE93, { 0, 4, 80 })
+
+typedef struct { int bEnable, bCDV, bXCD; } CODE11_PARAMS;
+SETTING(CODE11, &decoder.bCODE11, { 0, 0, 0 })
+
+typedef struct { int bEnable, bXSS, bCDV, bXCD; } CODABAR_PARAMS;
+SETTING(CODABAR, &decoder.bCODABAR, { 1, 0, 0, 0 })
+
+typedef struct { int bEnable, bGS1LIM, bGS1EXP; } GS1_PARAMS;
+SETTING(GS1, &decoder.bGS1, { 0, 0, 0 })
+
+typedef struct { int bEnable, bNumeric; } TELEPEN_PARAMS;
+SETTING(TELEPEN, &decoder.bTELEPEN, { 0, 0 })
