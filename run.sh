@@ -4,7 +4,7 @@
 # a DISPLAY it opens one under Xvfb (SCREEN sets its size, 800x600x24 by default).
 root=$(cd "$(dirname "$0")" && pwd)
 name=$1; shift
-exe=$(ls "$root"/build/bin/*/"$name.exe" | head -n 1)
+exe=$(ls "$root"/build/bin/*/"$name.exe" | grep -v "\.Tests/" | head -n 1)
 export MONO_IOMAP=all LD_LIBRARY_PATH="$root/build/native${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
 cd /
 if [ -n "$DISPLAY" ]; then exec mono "$exe" "$@"; fi
