@@ -54,9 +54,9 @@ namespace WLANNet
             {
                 // Entries are laid out back to back from SSID_list, so entry i starts i *
                 // SizeOf(WLAN_SSID) bytes past it; with a 40-byte entry, the third (i = 2) is at
-                // base + 80. ToInt32 cuts the address to 32 bits, so this holds only in a 32-bit
-                // process.
-                IntPtr ptr = new IntPtr(tList.SSID_list.ToInt32() + i * Marshal.SizeOf(element));
+                // base + 80. ToInt64 keeps the whole address, so this holds in a 64-bit process
+                // too.
+                IntPtr ptr = new IntPtr(tList.SSID_list.ToInt64() + i * Marshal.SizeOf(element));
                 // PtrToStructure fills an existing object, which needs WLAN_SSID to be a class;
                 // its fields are copied into a new entry below so that the array does not share
                 // this one reused instance.
@@ -82,8 +82,8 @@ namespace WLANNet
             for (int i = 0; i < tList.count; ++i)
             {
                 // This uses the same stride walk as the scan list, one WLAN_CONFIG_NAME per step
-                // from m_ConfigName, and is likewise limited to 32-bit addresses.
-                IntPtr ptr = new IntPtr(tList.m_ConfigName.ToInt32() + i * Marshal.SizeOf(element)); 
+                // from m_ConfigName, and likewise keeps the whole address.
+                IntPtr ptr = new IntPtr(tList.m_ConfigName.ToInt64() + i * Marshal.SizeOf(element)); 
                 Marshal.PtrToStructure(ptr, element);
                 tempList[iNum] = new WLAN_CONFIG_NAME();
                 tempList[iNum++].ConfigName = element.ConfigName;
@@ -300,6 +300,49 @@ namespace WLANNet
         public byte[] AP_Mac; 
         [MarshalAs(UnmanagedType.ByValArray, SizeConst = 4)] 
         public byte[] AP_IP; 
+    }
+
+    /// <summary>
+    /// One network of the scan list. A class, since GetBssidList fills it with PtrToStructure.
+    /// The name is the 32-byte SSID as 8-bit text, so an entry takes 40 bytes.
+    /// </summary>
+    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
+    public class WLAN_SSID
+    {
+        [MarshalAs(UnmanagedType.ByValTStr, SizeConst = 32)]
+        public string  SSIDName;
+        public int     privacy;
+        public int     Rssi;
+    }
+
+    /// <summary>
+    /// The scan list: count entries back to back from SSID_list, kept by the native side.
+    /// </summary>
+    [StructLayout(LayoutKind.Sequential)]
+    public struct WLAN_SSID_LIST
+    {
+        public int     count;
+        public IntPtr  SSID_list;
+    }
+
+    /// <summary>
+    /// One saved profile's name. A class, since GetAllConfigName fills it with PtrToStructure.
+    /// </summary>
+    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
+    public class WLAN_CONFIG_NAME
+    {
+        [MarshalAs(UnmanagedType.ByValTStr, SizeConst = 32)]
+        public string  ConfigName;
+    }
+
+    /// <summary>
+    /// The profile list: count names back to back from m_ConfigName, kept by the native side.
+    /// </summary>
+    [StructLayout(LayoutKind.Sequential)]
+    public struct WLAN_CONFIG_NAME_LIST
+    {
+        public int     count;
+        public IntPtr  m_ConfigName;
     }
     #endregion
 
