@@ -70,8 +70,7 @@ int SystemParametersInfo(unsigned action, unsigned param, char *pv, int winini)
     char line[256];
     if (!device_read_line("platform.txt", line, sizeof line)) strcpy(line, "PocketPC");
     size_t room = param ? param : 1;
-    strncpy(pv, line, room - 1);
-    pv[room - 1] = 0;
+    snprintf(pv, room, "%s", line); /* no padding: callers may pass more room than they have */
     return 1;
 }
 
