@@ -14,6 +14,7 @@
  * open, or secured and given its key, saves a profile named after the SSID and makes it the
  * active one; any other connect leaves the card unassociated. The card is associated while
  * the radio is on and the active profile's network is in range with the profile's key.
+ * Its card state reads "NOT INSERTED" with the radio off, else "NOT ASSOCIATED" or "ASSOCIATED".
  * Export writes the profiles to a file, one a line: NAME TYPE KEY ("-" for no key);
  * Import adds those of such a file (a profile of the same name is replaced).
  * A list returned stays valid until the next call of the same function. */
