@@ -70,7 +70,7 @@ int SystemParametersInfo(unsigned action, unsigned param, char *pv, int winini)
     char line[256];
     if (!device_read_line("platform.txt", line, sizeof line)) strcpy(line, "PocketPC");
     size_t room = param ? param : 1;
-    snprintf(pv, room, "%s", line); /* no padding: callers may pass more room than they have */
+    snprintf(pv, room, "%s", line); /* writes no further than the name: callers' buffers may be smaller than param */
     return 1;
 }
 
