@@ -491,7 +491,16 @@ namespace RFID_UHF_Net
             RFID_REGION_AUSTRALIA = 8,
             RFID_REGION_BRAZIL = 9,
             RFID_REGION_MALAYSIA = 10,
-            RFID_REGION_TAIWAN = 11
+            RFID_REGION_TAIWAN = 11,
+            KOREAN_NEW = RFID_REGION_KOREA_NEW,
+            USA = RFID_REGION_USA,
+            EURO_NEW = RFID_REGION_EURO_NEW,
+            JAPAN = RFID_REGION_JAPAN,
+            CHINA = RFID_REGION_CHINA,
+            AUSTRAILIA = RFID_REGION_AUSTRALIA,
+            BRAZIL = RFID_REGION_BRAZIL,
+            MALAYSIA = RFID_REGION_MALAYSIA,
+            TAIWAN = RFID_REGION_TAIWAN
         }
 
         /// <summary>Tag Area</summary>
@@ -798,6 +807,8 @@ namespace RFID_UHF_Net
         {
             /// <summary>Success</summary>
             RFID_STATUS_OK = 0,
+            _OK_ = RFID_STATUS_OK,
+            RFID_OK = RFID_STATUS_OK,
 		    /// <summary> An attempt was made to open an element that is already open.</summary>
 		    RFID_ERROR_ALREADY_OPEN = -9999,
 		    /// <summary>A buffer is insufficiently-large to hold requested data,</summary>

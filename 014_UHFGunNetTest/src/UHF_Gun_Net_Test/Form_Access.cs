@@ -347,6 +347,7 @@ namespace UHF_Gun_Net_Test
             this.button_Lock.Size = new System.Drawing.Size(57, 20);
             this.button_Lock.TabIndex = 30;
             this.button_Lock.Text = "Lock";
+            this.button_Lock.Click += new System.EventHandler(this.button_Lock_Click);
             // 
             // textBox_Kill_Pwd
             // 
@@ -501,7 +502,7 @@ namespace UHF_Gun_Net_Test
             // 255 pass through unchanged.
             ReadCmd.wlength = (byte)Convert.ToUInt16(textBox_WCnt.Text);
             ReadCmd.offset = (byte)Convert.ToUInt16(textBox_OffSet.Text);
-            ReadCmd.accpwd = Convert.ToUInt16(textBox_RWPwd.Text, 16);
+            ReadCmd.accpwd = Convert.ToUInt32(textBox_RWPwd.Text, 16);
 
             // Only the status comes back here. The data itself is shown by OnReceivedData.
             retvalue = _UHFNet.Read(ref ReadCmd);

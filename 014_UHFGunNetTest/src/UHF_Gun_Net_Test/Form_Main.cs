@@ -130,7 +130,7 @@ namespace UHF_Gun_Net_Test
             if(checkBox_CRC.Checked == true)
                 sEPC = szEPC.ToString().Substring(0,nLength);
             else if(checkBox_CRC.Checked == false)
-                sEPC = szEPC.ToString().Substring(0,nLength-2);
+                sEPC = szEPC.ToString().Substring(0,nLength-4);
             InsertListView(sEPC);  // Insert SERIAL_NUM
 
             // Once mode stops after the first tag. Resetting m_bTriggerUp lets the next trigger
