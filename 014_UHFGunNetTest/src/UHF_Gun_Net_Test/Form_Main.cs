@@ -125,7 +125,7 @@ namespace UHF_Gun_Net_Test
             string sEPC = null;
 
             // GetData fills the builder and returns the valid length. With CRC unchecked the last
-            // two characters are cut. For example, a length of 28 keeps 26.
+            // four characters (the CRC-16) are cut. For example, a length of 32 keeps 28.
             nLength = UHFNet.GetData(szEPC);
             if(checkBox_CRC.Checked == true)
                 sEPC = szEPC.ToString().Substring(0,nLength);
