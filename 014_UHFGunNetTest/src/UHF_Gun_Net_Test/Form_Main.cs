@@ -125,12 +125,12 @@ namespace UHF_Gun_Net_Test
             string sEPC = null;
 
             // GetData fills the builder and returns the valid length. With CRC unchecked the last
-            // two characters are cut. For example, a length of 28 keeps 26.
+            // four characters (the CRC-16) are cut. For example, a length of 32 keeps 28.
             nLength = UHFNet.GetData(szEPC);
             if(checkBox_CRC.Checked == true)
                 sEPC = szEPC.ToString().Substring(0,nLength);
             else if(checkBox_CRC.Checked == false)
-                sEPC = szEPC.ToString().Substring(0,nLength-2);
+                sEPC = szEPC.ToString().Substring(0,nLength-4);
             InsertListView(sEPC);  // Insert SERIAL_NUM
 
             // Once mode stops after the first tag. Resetting m_bTriggerUp lets the next trigger
