@@ -154,6 +154,8 @@ int RFID_Open(void)
     pthread_mutex_lock(&lock);
     radio = !strcmp(line, "13.56MHz") ? TYPE_13_56MHZ : !strcmp(line, "125kHz") ? TYPE_125KHZ : 0;
     power = radio != 0;
+    continuous = 0;
+    pending[0] = 0;
     pthread_mutex_unlock(&lock);
     fprintf(stderr, "RFID: power %s\n", power ? "on" : "off");
     return radio;
