@@ -1,19 +1,19 @@
 /* Stand-in for RFID.dll, the HF (13.56 MHz) / LF (125 kHz) reader library that RFIDNet wraps:
  * every RFID_ function RFIDNet imports. Each output buffer comes with its size.
- * Open powers the reader on and takes its radio from DEVICE_DIR/hf_tags.txt (none, and no
- * power, without a radio line: no reader); the tag type
- * (an index into the radio's list below, 0 at start), multi-tag mode, antenna (on) and power
- * are held. A tag is in the field when the reader is powered with the antenna on, the tag's
- * type is in the radio's list and is the tag type set (ACTIVATE_ALL_TAG(S) takes every
- * type of the list). Select, block reads/writes, login and transfer act on the first such tag; writes
- * persist for the run. TagIt commands act on the first TAGIT tag, whatever the tag type.
+ * Open powers the reader on and takes its radio from DEVICE_DIR/hf_tags.txt (no radio line: no
+ * reader, no power). The tag type (an index into the radio's list below, 0 at start), multi-tag
+ * mode, antenna (on) and power are held. A tag is in the field when the reader is powered with
+ * the antenna on, the tag's type is in the radio's list and is the tag type set
+ * (ACTIVATE_ALL_TAG(S) takes every type of the list). Select, block reads/writes, login and
+ * transfer act on the first such tag; writes persist for the run. TagIt commands act on the
+ * first TAGIT tag, whatever the tag type.
  * Replies are hex text, or one letter: N no tag in the field, F failed (block out of range,
  * bad data or frame), X wrong key, ? unknown command; a login that succeeds answers L.
- * Continuous read makes GetData answer, every READ_MS, the next tag's serial (the first
- * tag's only, unless multi-tag is on); a command's reply (SendCommand, SendTransferCommand)
- * waits for the next GetData. SoundPlay and PowerSupply are logged on stderr and recorded
- * (RfidSoundCount, RfidPower). RfidPowerResume, the stand-in's own export, posts
- * WM_POWER_RESUME to the window RFID_RegisterMsgWnd gave.
+ * Continuous read makes GetData answer, every READ_MS, the next tag's serial (the first tag's
+ * only, unless multi-tag is on); a command's reply (SendCommand, SendTransferCommand) waits for
+ * the next GetData. SoundPlay and PowerSupply are logged on stderr and recorded (RfidSoundCount,
+ * RfidPower). RfidPowerResume, the stand-in's own export, posts WM_POWER_RESUME to the window
+ * RFID_RegisterMsgWnd gave.
  * DEVICE_DIR file:
  *   hf_tags.txt  first line the radio, 13.56MHz or 125kHz; then one tag a line, fields apart
  *                by spaces: TYPE SERIAL KEY BLOCKS [APDU=REPLY ...]. TYPE is a name of the
@@ -58,8 +58,8 @@ static const char *type_name(int index)
     return radio ? types[radio - 1][index] : "";
 }
 
-/* Reads tag number n of the file (all tags when in_field is 0, else those in the field). */
-static int load_tag(int n, int in_field, int tagit, tag *t)
+/* Reads tag number n (0 first) of those in the field, of the TAGIT ones when tagit is set. */
+static int load_tag(int n, int tagit, tag *t)
 {
     FILE *f = device_open("hf_tags.txt");
     if (!f) return 0;
@@ -73,13 +73,11 @@ static int load_tag(int n, int in_field, int tagit, tag *t)
         if (fields < 2) continue;
         const char *as = strcmp(t->type, "TAGIT") ? t->type : "ISO_15693";
         if (tagit && strcmp(t->type, "TAGIT")) continue;
-        if (in_field) {
-            if (!power || !antenna || !radio) continue;
-            int listed = 0;
-            for (int i = 0; i < 8; i++) listed |= !strcmp(types[radio - 1][i], as);
-            if (!listed) continue;
-            if (!tagit && strcmp(type_name(tag_type), as) && strncmp(type_name(tag_type), "ACTIVATE_ALL", 12)) continue;
-        }
+        if (!power || !antenna || !radio) continue;
+        int listed = 0;
+        for (int i = 0; i < 8; i++) listed |= !strcmp(types[radio - 1][i], as);
+        if (!listed) continue;
+        if (!tagit && strcmp(type_name(tag_type), as) && strncmp(type_name(tag_type), "ACTIVATE_ALL", 12)) continue;
         if (n-- > 0) continue;
         if (fields < 3 || !strcmp(t->key, "-")) t->key[0] = 0;
         if (fields >= 4 && strcmp(blocks, "-")) {
@@ -143,7 +141,7 @@ static int hex_number(const char *s)
 static int block_command(const char *start, const char *count, const char *data, char *out, int size)
 {
     tag t;
-    if (!load_tag(0, 1, 0, &t)) { put(out, size, power ? "N" : ""); return 0; }
+    if (!load_tag(0, 0, &t)) { put(out, size, power ? "N" : ""); return 0; }
     return blocks(&t, hex_number(start), count ? hex_number(count) : 1, data, out, size);
 }
 
@@ -208,7 +206,7 @@ int RFID_SoundPlay(int mode)
 int RFID_SelectTag(char *serial, int size)
 {
     tag t;
-    int found = load_tag(0, 1, 0, &t);
+    int found = load_tag(0, 0, &t);
     put(serial, size, found ? t.serial : "");
     return found;
 }
@@ -236,7 +234,7 @@ int RFID_WriteMultiBlock(const char *start, const char *count, const char *data,
 int RFID_LoginTag(const char *key, char *reply, int size)
 {
     tag t;
-    if (!load_tag(0, 1, 0, &t)) { put(reply, size, power ? "N" : ""); return 0; }
+    if (!load_tag(0, 0, &t)) { put(reply, size, power ? "N" : ""); return 0; }
     size_t len = strlen(t.key), given = key ? strlen(key) : 0;
     int ok = len && given == len && !strcasecmp(key, t.key);
     /* Mifare: sector, key type AA or BB, then the key; the sector's 4 blocks must exist. */
@@ -273,7 +271,7 @@ int RFID_SendCommand(const char *cmd, const char *param)
 {
     tag t;
     char reply[64] = "";
-    if (power && cmd && !strcmp(cmd, "s")) snprintf(reply, sizeof reply, "%s", load_tag(0, 1, 0, &t) ? t.serial : "N");
+    if (power && cmd && !strcmp(cmd, "s")) snprintf(reply, sizeof reply, "%s", load_tag(0, 0, &t) ? t.serial : "N");
     else if (power) strcpy(reply, "?");
     pthread_mutex_lock(&lock);
     strcpy(pending, reply);
@@ -289,7 +287,7 @@ int RFID_SendTransferCommand(const char *frame)
     int len = frame ? (int)strlen(frame) : 0;
     if (len >= 2) memcpy(length, frame, 2);
     if (!power) ;
-    else if (!load_tag(0, 1, 0, &t)) strcpy(reply, "N");
+    else if (!load_tag(0, 0, &t)) strcpy(reply, "N");
     else if (len < 6 || len % 2 || !is_hex(frame, len) || hex_number(length) != (len - 4) / 2
              || strncasecmp(frame + 2, "0F", 2)) strcpy(reply, "F");
     else {
@@ -309,13 +307,13 @@ int RFID_GetData(char *data, int size)
     char reply[2048];
     strcpy(reply, pending);
     pending[0] = 0;
-    int reading = continuous && !reply[0], n = multi_tag ? next_tag++ : 0;
+    int reading = continuous && !reply[0], n = reading && multi_tag ? next_tag++ : 0;
     pthread_mutex_unlock(&lock);
     tag t;
     if (reading) {
         usleep(READ_MS * 1000);
         /* Past the last tag in the field, multi-tag reading starts over at the first. */
-        if (load_tag(n, 1, 0, &t) || (n > 0 && load_tag(0, 1, 0, &t) && (next_tag = 1)))
+        if (load_tag(n, 0, &t) || (n > 0 && load_tag(0, 0, &t) && (next_tag = 1)))
             strcpy(reply, t.serial);
     }
     put(data, size, reply);
@@ -325,7 +323,7 @@ int RFID_GetData(char *data, int size)
 int RFID_TagItInventory(char *uid, int size)
 {
     tag t;
-    int found = radio == TYPE_13_56MHZ && load_tag(0, 1, 1, &t);
+    int found = load_tag(0, 1, &t);
     put(uid, size, found ? t.serial : "");
     return found;
 }
@@ -333,14 +331,14 @@ int RFID_TagItInventory(char *uid, int size)
 int RFID_TagItReadBlock(int block, char *data, int size)
 {
     tag t;
-    if (radio != TYPE_13_56MHZ || !load_tag(0, 1, 1, &t)) { put(data, size, ""); return 0; }
+    if (!load_tag(0, 1, &t)) { put(data, size, ""); return 0; }
     return blocks(&t, block, 1, NULL, data, size);
 }
 
 int RFID_TagItWriteBlock(int block, const char *data, char *reply, int size)
 {
     tag t;
-    if (radio != TYPE_13_56MHZ || !load_tag(0, 1, 1, &t)) { put(reply, size, ""); return 0; }
+    if (!load_tag(0, 1, &t)) { put(reply, size, ""); return 0; }
     return blocks(&t, block, 1, data ? data : "", reply, size);
 }
 
