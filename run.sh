@@ -5,7 +5,7 @@
 root=$(cd "$(dirname "$0")" && pwd)
 name=$1; shift
 exe=$(ls "$root"/build/bin/*/"$name.exe" | grep -v "\.Tests/" | head -n 1)
-export MONO_IOMAP=all LD_LIBRARY_PATH="$root/build/native${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
+export FONTCONFIG_FILE="$root/fonts.conf" MONO_IOMAP=all LD_LIBRARY_PATH="$root/build/native${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
 cd /
 if [ -n "$DISPLAY" ]; then exec mono "$exe" "$@"; fi
 exec xvfb-run -a -s "-screen 0 ${SCREEN:-800x600x24}" mono "$exe" "$@"

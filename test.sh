@@ -5,7 +5,7 @@ cd "$(dirname "$0")"
 root=$(pwd)
 sh build.sh || exit 1
 runner=$(ls -d "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/*/tools/net48/xunit.console.exe | tail -n 1)
-export MONO_IOMAP=all LD_LIBRARY_PATH="$root/build/native${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
+export FONTCONFIG_FILE="$root/fonts.conf" MONO_IOMAP=all LD_LIBRARY_PATH="$root/build/native${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
 log=build/test.log
 : > "$log"
 for t in build/bin/*.Tests/*.Tests.dll; do

@@ -370,7 +370,7 @@ namespace WLANTestNet
             // 
             this.m_button_Export.Location = new System.Drawing.Point(144, 87);
             this.m_button_Export.Name = "m_button_Export";
-            this.m_button_Export.Size = new System.Drawing.Size(72, 22);
+            this.m_button_Export.Size = new System.Drawing.Size(72, 21);
             this.m_button_Export.TabIndex = 4;
             this.m_button_Export.Text = "Export";
             this.m_button_Export.Click += new System.EventHandler(this.m_button_Export_Click);
@@ -379,7 +379,7 @@ namespace WLANTestNet
             // 
             this.m_button_Import.Location = new System.Drawing.Point(13, 87);
             this.m_button_Import.Name = "m_button_Import";
-            this.m_button_Import.Size = new System.Drawing.Size(72, 22);
+            this.m_button_Import.Size = new System.Drawing.Size(72, 21);
             this.m_button_Import.TabIndex = 3;
             this.m_button_Import.Text = "Import";
             this.m_button_Import.Click += new System.EventHandler(this.m_button_Import_Click);
@@ -442,7 +442,7 @@ namespace WLANTestNet
             // 
             this.button2.Location = new System.Drawing.Point(144, 91);
             this.button2.Name = "button2";
-            this.button2.Size = new System.Drawing.Size(72, 22);
+            this.button2.Size = new System.Drawing.Size(72, 21);
             this.button2.TabIndex = 8;
             this.button2.Text = "Delete";
             this.button2.Click += new System.EventHandler(this.button2_Click);
@@ -451,7 +451,7 @@ namespace WLANTestNet
             // 
             this.button1.Location = new System.Drawing.Point(13, 91);
             this.button1.Name = "button1";
-            this.button1.Size = new System.Drawing.Size(72, 22);
+            this.button1.Size = new System.Drawing.Size(72, 21);
             this.button1.TabIndex = 7;
             this.button1.Text = "Connect";
             this.button1.Click += new System.EventHandler(this.button1_Click);
