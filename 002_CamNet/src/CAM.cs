@@ -39,6 +39,22 @@ namespace CamNet
         public const int OPTION_IMAGE_FILENAME_PREF_SERIAL = 0x00000001;
 
         /// <summary>
+        /// The save format and the name prefix as Form_Cam_VGA names them: RAW is the BMP format,
+        /// the enabled prefix is the date.
+        /// </summary>
+        public enum OUT_FORMAT
+        {
+            TYPE_RAW = OPTION_SAVE_FORMAT_BMP,
+            TYPE_JPG = OPTION_SAVE_FORMAT_JPG,
+        }
+
+        public enum SAVE_PREFIX
+        {
+            PREFIX_ENABLE = OPTION_IMAGE_FILENAME_PREF_DATE,
+            PREFIX_DISABLE = OPTION_IMAGE_FILENAME_PREF_SERIAL,
+        }
+
+        /// <summary>
         /// Same value as the AF status message handled in CamMessageWindow.
         /// </summary>
         public const int WM_STATUS_AF = ( ( 0x1400 ) + 2 );
@@ -148,6 +164,80 @@ namespace CamNet
 
         [DllImport( "CAM.dll" )]
         private static extern SCANNER_TYPE CAM_GetScannerType();	//스캐너 폰 끼리 구분하기
+        #endregion
+
+        #region 이전 API (Form_Cam, Form_SaveOption)
+        [DllImport( "CAM.dll" )]
+        private static extern MODEL_TYPE CAM_GetModelType();
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_OpenEx( System.IntPtr hWnd, CAMERA_MODE mode, VIDEO_TYPE video );
+
+        /// <summary>
+        /// Writes the saved file's path into strPath as UTF-16 characters, NUL-terminated.
+        /// </summary>
+        [DllImport( "CAM.dll", CharSet = CharSet.Unicode )]
+        private static extern int CAM_CaptureEx( SAVE_TYPE type, int bAutoInit, [In, Out] char[] strPath );
+
+        [DllImport( "CAM.dll" )]
+        private static extern AF_MODE CAM_GetAfMode();
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_SetAfMode( AF_MODE mode );
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_GetRegInsertDateTimeEnable();
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_SetInsertDateTimeEnable( int bEnable );
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_GetRegExifEnable();
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_GetRegExifGpsEnable();
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_GetHistoEqual();
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_GetRegCapturePathEx( StringBuilder strPath, StringBuilder strName );
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_SetRegCapturePath( StringBuilder strPath, StringBuilder strName );
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_GetZoom();
+
+        [DllImport( "CAM.dll" )]
+        private static extern WHITE_BALANCE CAM_GetWhiteBalance();
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_SetWhiteBalance( WHITE_BALANCE wb );
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_GetContrast();
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_SetContrast( int nContrast );
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_GetSharpness();
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_SetSharpness( int nSharpness );
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_GetFlashState();
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_AlwaysFlash( int bOn );
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_GetQuality();
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_SetQuality( int nQuality );
         #endregion
         /// <summary>
         /// Each field is a fixed 21-character inline buffer, so longer strings are cut to fit when
@@ -316,6 +406,165 @@ namespace CamNet
         public SCANNER_TYPE GetScannerType()	//스캐너 폰 끼리 구분하기
         {
             return CAM_GetScannerType();
+        }
+        #endregion
+
+        #region 이전 API (Form_Cam, Form_SaveOption)
+        public MODEL_TYPE GetModelType()
+        {
+            return CAM_GetModelType();
+        }
+
+
+        public bool Open( System.IntPtr hWnd, CAMERA_MODE mode, VIDEO_TYPE video )
+        {
+            return Convert.ToBoolean( CAM_OpenEx( hWnd, mode, video ) );
+        }
+
+
+        /// <summary>
+        /// strPath receives the saved file's path, NUL-terminated.
+        /// </summary>
+        public bool CaptureEx( SAVE_TYPE type, bool bAutoInit, char[] strPath )
+        {
+            return Convert.ToBoolean( CAM_CaptureEx( type, Convert.ToInt32( bAutoInit ), strPath ) );
+        }
+
+
+        public AF_MODE GetAfMode()
+        {
+            return CAM_GetAfMode();
+        }
+
+
+        public bool SetAfMode( AF_MODE mode )
+        {
+            return Convert.ToBoolean( CAM_SetAfMode( mode ) );
+        }
+
+
+        public bool GetRegInsertDateTimeEnable()
+        {
+            return Convert.ToBoolean( CAM_GetRegInsertDateTimeEnable() );
+        }
+
+
+        public bool SetInsertDateTimeEnable( bool bEnable )
+        {
+            return Convert.ToBoolean( CAM_SetInsertDateTimeEnable( Convert.ToInt32( bEnable ) ) );
+        }
+
+
+        public bool GetRegExifEnable()
+        {
+            return Convert.ToBoolean( CAM_GetRegExifEnable() );
+        }
+
+
+        public bool GetRegExifGpsEnable()
+        {
+            return Convert.ToBoolean( CAM_GetRegExifGpsEnable() );
+        }
+
+
+        public bool GetHistoEqual()
+        {
+            return Convert.ToBoolean( CAM_GetHistoEqual() );
+        }
+
+
+        public bool GetRegCapturePathEx( StringBuilder strPath, StringBuilder strName )
+        {
+            return Convert.ToBoolean( CAM_GetRegCapturePathEx( strPath, strName ) );
+        }
+
+
+        public bool SetRegCapturePath( StringBuilder strPath, StringBuilder strName )
+        {
+            return Convert.ToBoolean( CAM_SetRegCapturePath( strPath, strName ) );
+        }
+
+
+        public int GetZoom()
+        {
+            return CAM_GetZoom();
+        }
+
+
+        public WHITE_BALANCE GetWhiteBalance()
+        {
+            return CAM_GetWhiteBalance();
+        }
+
+
+        public bool SetWhiteBalance( WHITE_BALANCE wb )
+        {
+            return Convert.ToBoolean( CAM_SetWhiteBalance( wb ) );
+        }
+
+
+        public bool SetBrightness( int nBrightness )
+        {
+            return Convert.ToBoolean( CAM_Brightness( nBrightness ) );
+        }
+
+
+        public int GetContrast()
+        {
+            return CAM_GetContrast();
+        }
+
+
+        public bool SetContrast( int nContrast )
+        {
+            return Convert.ToBoolean( CAM_SetContrast( nContrast ) );
+        }
+
+
+        public int GetSharpness()
+        {
+            return CAM_GetSharpness();
+        }
+
+
+        public bool SetSharpness( int nSharpness )
+        {
+            return Convert.ToBoolean( CAM_SetSharpness( nSharpness ) );
+        }
+
+
+        public bool GetFlashState()
+        {
+            return Convert.ToBoolean( CAM_GetFlashState() );
+        }
+
+
+        public bool AlwaysFlash( bool bOn )
+        {
+            return Convert.ToBoolean( CAM_AlwaysFlash( Convert.ToInt32( bOn ) ) );
+        }
+
+
+        public int GetQuality()
+        {
+            return CAM_GetQuality();
+        }
+
+
+        public bool SetQuality( int nQuality )
+        {
+            return Convert.ToBoolean( CAM_SetQuality( nQuality ) );
+        }
+
+
+        /// <summary>
+        /// The date and version of this wrapper (CamNet.dll) itself.
+        /// </summary>
+        public void GetNetVersion( out string strDate, out string strRevision )
+        {
+            System.Reflection.Assembly asm = typeof( Cam ).Assembly;
+            strDate = System.IO.File.GetLastWriteTime( asm.Location ).ToString( "yyyy-MM-dd" );
+            strRevision = asm.GetName().Version.ToString();
         }
         #endregion
     }

@@ -6,6 +6,7 @@ namespace CamNet
     public delegate void GPSStatusDelegate( bool bOn );
     public delegate void CaptureNotifyDelegate( CAP_STATUS status );
     public delegate void ImagerConvertDelegate();
+    public delegate void DeviceResumeDelegate();
 
     /// <summary>
     /// Values are bit flags, so several stages can be combined in one notification.
@@ -22,6 +23,14 @@ namespace CamNet
         /// </summary>
         CAP_STATUS_ALL_PROCESS_END = ( CAP_STATUS_IMG_TRANSFORM | CAP_STATUS_IMG_SCALE_UP | CAP_STATUS_END ),
         CAP_STATUS_COPY_DATA = 32,
+        // Names Form_Cam_VGA uses: aliases of the stage meant, new flags after the last.
+        CAPSTATUS_BEGIN = CAP_STATUS_START,
+        CAPSTATUS_PROCESSING = CAP_STATUS_IMG_TRANSFORM,
+        CAPSTATUS_MAKEFILE = CAP_STATUS_IMG_SAVE,
+        CAPSTATUS_END = CAP_STATUS_END,
+        CAPSTATUS_MAKEJPEG = 64,
+        CAPSTATUS_BUTTONPUSH = 128,
+        CAPSTATUS_ERROR = 256,
     };
 
 }

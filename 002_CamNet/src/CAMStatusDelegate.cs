@@ -9,6 +9,13 @@ namespace CamNet
     {
         AF_STATUS_IDLE = -1,
         AF_STATUS_START = 1,
-        AF_STATUS_FINISH = 0
+        AF_STATUS_FINISH = 0,
+        // Names the camera forms use.
+        AFSTATUS_AUTO_FOCUSING = AF_STATUS_START,
+        AFSTATUS_AUTO_FOCUSED = AF_STATUS_FINISH,
+        AFSTATUS_CLASSIC_FOCUSING = 2,
+        AF_CHECK = AF_STATUS_START,
+        AF_OK = AF_STATUS_FINISH,
+        AF_FAIL = 3,
     }
 }

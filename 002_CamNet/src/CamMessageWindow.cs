@@ -16,6 +16,10 @@ namespace CamNet
         protected const int WM_CONVERT = ( 0x0400 + 232 );
         protected const int WM_GPS_ON = ( 0x1400 + 3 );
         protected const int WM_SHOW_CAP_STATUS = ( 0x0400 + 5 );
+        /// <summary>
+        /// Posted by CAM.dll after the device wakes, while RegisterPowerResume( true ) is in force.
+        /// </summary>
+        protected const int WM_POWER_RESUME = ( 0x1400 + 4 );
         private CameraMessage m_CamClass;
 
         public CamMessageWindow( CameraMessage container )
@@ -49,6 +53,11 @@ namespace CamNet
                     {
                         // WParam may carry one CAP_STATUS flag or a combination of them.
                         m_CamClass.OnCaptureNotify( (CAP_STATUS)(int)msg.WParam );
+                    }
+                    break;
+                case WM_POWER_RESUME:
+                    {
+                        m_CamClass.OnDeviceResume();
                     }
                     break;
             }

@@ -41,6 +41,12 @@ namespace CamNet
                 m_ImagerConvertFunc();
         }
 
+        internal void OnDeviceResume()
+        {
+            if ( m_DeviceResumeFunc != null )
+                m_DeviceResumeFunc();
+        }
+
         /// <summary>
         /// Backing fields are read without the lock used by add and remove, so a subscription
         /// racing with a message may or may not see that message.
@@ -49,6 +55,7 @@ namespace CamNet
         GPSStatusDelegate m_GPSStatusFunc;
         ImagerConvertDelegate m_ImagerConvertFunc;
         CaptureNotifyDelegate m_CaptureNotifyFunc;
+        DeviceResumeDelegate m_DeviceResumeFunc;
 
         public event AFStatusDelegate AFStatusFunc
         {
@@ -88,9 +95,21 @@ namespace CamNet
             remove { this.m_CaptureNotifyFunc -= value; }
         }
 
+        public event DeviceResumeDelegate DeviceResumeFunc
+        {
+            [MethodImplAttribute( MethodImplOptions.Synchronized )]
+            add { this.m_DeviceResumeFunc += value; }
+
+            [MethodImplAttribute( MethodImplOptions.Synchronized )]
+            remove { this.m_DeviceResumeFunc -= value; }
+        }
+
 
         [DllImport( "CAM.dll" )]
         private static extern void CAM_RegisterMsgWnd( IntPtr hWnd );
+
+        [DllImport( "CAM.dll" )]
+        private static extern int CAM_RegisterPowerResume( int bRegister );
 
         CamMessageWindow m_MsgWindow;
 
@@ -102,6 +121,15 @@ namespace CamNet
         {
             m_MsgWindow = new CamMessageWindow( this );
             CAM_RegisterMsgWnd( m_MsgWindow.Hwnd );
+        }
+
+        /// <summary>
+        /// While registered, CAM.dll posts the power-resume message to this window after the
+        /// device wakes, and DeviceResumeFunc is raised.
+        /// </summary>
+        public bool RegisterPowerResume( bool bRegister )
+        {
+            return Convert.ToBoolean( CAM_RegisterPowerResume( Convert.ToInt32( bRegister ) ) );
         }
     }
 }
