@@ -708,7 +708,7 @@ namespace CamNetTest
 
                         // The viewer is opened after every completed capture, whether or not
                         // metadata was written.
-                        System.Diagnostics.Process.Start(m_strViewerPath, CurPath);  
+                        System.Diagnostics.Process.Start(m_strViewerPath, "\"" + CurPath.Split('\0')[0] + "\"");  
 
                     }
                     break;

@@ -385,7 +385,7 @@ namespace CamNetTest
 			m_bExifGps = m_Cam.GetRegExifGpsEnable();
 			if(m_bExifGps == true)
 			{
-				m_Cam.UseGPSExifData(true);
+				m_Cam.UseGPSExifData(1);
 			} // 2006.01.03
 
 			if(true == m_Cam.GetHistoEqual())
@@ -547,7 +547,7 @@ namespace CamNetTest
 			{
 				if(m_bEnableViewer == true)
 				{
-					System.Diagnostics.Process.Start(@"\Flash Disk\Camera\Viewer.exe", strPath);
+					System.Diagnostics.Process.Start(@"\Flash Disk\Camera\Viewer.exe", "\"" + strPath.Split('\0')[0] + "\"");
 				}
 			}
 			catch(System.Exception)
@@ -745,7 +745,7 @@ namespace CamNetTest
 			dlgSave.m_bEnableViewer = m_bEnableViewer;
 			dlgSave.m_UseEXIF = m_bUseExif;
 			dlgSave.m_bDateTime = m_bDateTime;
-			dlgSave.m_SaveType = m_SaveType;
+			dlgSave.m_SaveType = (Form_SaveOption.SAVE_TYPE)m_SaveType;
 
 			dlgSave.ShowDialog();		
 			if(dlgSave.m_bOK==true)
@@ -756,7 +756,7 @@ namespace CamNetTest
 				m_bAutoInit = dlgSave.m_bAutoInit;
 				m_bUseExif = dlgSave.m_UseEXIF;
 				m_bDateTime = dlgSave.m_bDateTime;
-				m_SaveType = dlgSave.m_SaveType;
+				m_SaveType = (SAVE_TYPE)dlgSave.m_SaveType;
 				m_bEnableViewer = dlgSave.m_bEnableViewer;
 
 				m_Cam.SetInsertDateTimeEnable(m_bDateTime);
@@ -833,7 +833,7 @@ namespace CamNetTest
 		
         private	void LoadRegCamOption()
 		{
-			RegistryKey Rkey = Registry.CurrentUser.CreateSubKey( @"Software\\Microsoft\\Pictures\\Camera\\USER" );
+			RegistryKey Rkey = Registry.CurrentUser.CreateSubKey( @"Software\Microsoft\Pictures\Camera\USER" );
 			if(Rkey !=null)
 			{
 				Object objValue=null;

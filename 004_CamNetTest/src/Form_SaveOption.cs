@@ -331,7 +331,7 @@ namespace CamNetTest
 			String szNetDLLDate;
 			String szNetDLLRevision;
 
-			m_Cam.GetVersion(wString, nString);
+			m_Cam.GetVersion(wString, nString, new StringBuilder());
 
 			m_szAPP_version.Text = "APP:" + APPVERSION + " (" + APPRELEASE + ")";
 			m_Cam.GetNetVersion(out szNetDLLDate, out szNetDLLRevision);
@@ -442,7 +442,7 @@ namespace CamNetTest
 
 
 			// GPS goes straight to the camera, not into m_bUseGps.
-			m_Cam.UseGPSExifData(checkBox_Exif_Gps.Checked);
+			m_Cam.UseGPSExifData(Convert.ToInt32(checkBox_Exif_Gps.Checked));
 			m_bDateTime = CheckDateTime.Checked;
 
 			m_bEnableViewer = checkBox_ViewAfterCapturing.Checked;
