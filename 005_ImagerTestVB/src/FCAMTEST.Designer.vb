@@ -39,7 +39,7 @@ Partial Public Class FCAMTEST
         '
         Me.BN_CLOSE.Location = New System.Drawing.Point(3, 243)
         Me.BN_CLOSE.Name = "BN_CLOSE"
-        Me.BN_CLOSE.Size = New System.Drawing.Size(234, 20)
+        Me.BN_CLOSE.Size = New System.Drawing.Size(234, 22)
         Me.BN_CLOSE.TabIndex = 12
         Me.BN_CLOSE.Text = "CLOSE"
         '
@@ -47,7 +47,7 @@ Partial Public Class FCAMTEST
         '
         Me.BN_CAMOPTION.Location = New System.Drawing.Point(124, 217)
         Me.BN_CAMOPTION.Name = "BN_CAMOPTION"
-        Me.BN_CAMOPTION.Size = New System.Drawing.Size(113, 20)
+        Me.BN_CAMOPTION.Size = New System.Drawing.Size(113, 22)
         Me.BN_CAMOPTION.TabIndex = 11
         Me.BN_CAMOPTION.Text = "CAM OPTION"
         '
@@ -55,7 +55,7 @@ Partial Public Class FCAMTEST
         '
         Me.BN_CAPTURE.Location = New System.Drawing.Point(3, 217)
         Me.BN_CAPTURE.Name = "BN_CAPTURE"
-        Me.BN_CAPTURE.Size = New System.Drawing.Size(113, 20)
+        Me.BN_CAPTURE.Size = New System.Drawing.Size(113, 22)
         Me.BN_CAPTURE.TabIndex = 10
         Me.BN_CAPTURE.Text = "CAPTURE"
         '
@@ -63,7 +63,7 @@ Partial Public Class FCAMTEST
         '
         Me.BN_PRESTOP.Location = New System.Drawing.Point(124, 191)
         Me.BN_PRESTOP.Name = "BN_PRESTOP"
-        Me.BN_PRESTOP.Size = New System.Drawing.Size(113, 20)
+        Me.BN_PRESTOP.Size = New System.Drawing.Size(113, 22)
         Me.BN_PRESTOP.TabIndex = 9
         Me.BN_PRESTOP.Text = "PREVIEW STOP"
         '
@@ -71,7 +71,7 @@ Partial Public Class FCAMTEST
         '
         Me.BN_PRESTART.Location = New System.Drawing.Point(3, 191)
         Me.BN_PRESTART.Name = "BN_PRESTART"
-        Me.BN_PRESTART.Size = New System.Drawing.Size(113, 20)
+        Me.BN_PRESTART.Size = New System.Drawing.Size(113, 22)
         Me.BN_PRESTART.TabIndex = 8
         Me.BN_PRESTART.Text = "PREVIEW START"
         '

@@ -10,6 +10,7 @@ Public Class FIQTEST
 
     '--------------------------------------==>
     Private Sub FIQTEST_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        AddHandler m_Imager.ImagerDataEvent, AddressOf OnIQImaging
     End Sub
 
     '--------------------------------------==>
