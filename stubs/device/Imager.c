@@ -164,6 +164,14 @@ int IMG_CAMCapture(void)
                             sizes[p.nResolution][0], sizes[p.nResolution][1]);
 }
 
+/* Posts WM_IQ_DATA to the window, from a thread of its own: the imaging thread never enters
+ * the runtime, so a process that ends while imaging runs is not held up by it. */
+static void *deliver(void *wnd)
+{
+    PostMessage((intptr_t)wnd, WM_IQ_DATA, 0, 0);
+    return NULL;
+}
+
 /* IQ imaging of session id: every IQ_MS, the next barcode of the IQ type, until stopped. */
 static void *iq_imaging(void *arg)
 {
@@ -186,8 +194,9 @@ static void *iq_imaging(void *arg)
             continue;
         pthread_mutex_lock(&lock);
         if (imaging && id == session) {
+            pthread_t thread;
             snprintf(iq_data, sizeof iq_data, "%s", data);
-            PostMessage(wnd, WM_IQ_DATA, 0, 0);
+            if (pthread_create(&thread, NULL, deliver, (void *)wnd) == 0) pthread_detach(thread);
         }
         pthread_mutex_unlock(&lock);
     }
