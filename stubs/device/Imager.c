@@ -2,14 +2,15 @@
  * camera, the decoder options, the centering window and IQ imaging. Options, decoder options
  * and the centering window are held from the defaults below and returned as last set; preview
  * start and stop are recorded, and Capture needs a running preview. Capture writes a blank
- * placeholder image (grey JPG or white BMP) at CAM_PARAMS' resolution and format into its folder
- * (CE path; backslashes become slashes, missing folders are made), named by save mode: 0 the
- * date and time (yyyyMMdd_HHmmss, _1, _2, ... when taken), 1 the file name and the first free
- * number (NAME0001), 2 the file name (replaced). IQ imaging, from Start (with the window to tell)
- * to Stop, looks every IQ_MS at the barcodes in front of it from the first line of
- * DEVICE_DIR/barcodes.txt on: each barcode of the IQ type (AZTEC or CODE39) has a blank IQ image
- * (BMP, IQ_WIDTH x IQ_HEIGHT) saved by IQ_PARAMS' folder, save mode and name as above, is kept
- * for IMG_IQGetData, and WM_IQ_DATA is posted to the window; other barcodes are passed over.
+ * placeholder image (grey JPG or white BMP) at CAM_PARAMS' resolution and format into its
+ * folder (CE path, the root when empty; backslashes become slashes, missing folders are made),
+ * named by save mode: 0 the date and time (yyyyMMdd_HHmmss, _1, _2, ... when taken), 1 the file
+ * name and the first free number (NAME0001), 2 the file name (replaced). IQ imaging, from Start
+ * (with the window to tell) to Stop, looks every IQ_MS at the barcodes in front of it from the
+ * first line of DEVICE_DIR/barcodes.txt on: each barcode of the IQ type (AZTEC or CODE39) has a
+ * blank IQ image (BMP, IQ_WIDTH x IQ_HEIGHT) saved by IQ_PARAMS' folder, save mode and name as
+ * above, is kept for IMG_IQGetData, and WM_IQ_DATA is posted to the window; other barcodes are
+ * passed over.
  * DEVICE_DIR files:
  *   barcodes.txt  one barcode a line: the type's name (AZTEC, CODE39, EAN13, ...), a space, the
  *                 data */
@@ -36,7 +37,9 @@ typedef struct {
     char szFileName[MAX_PATH];
 } CAM_PARAMS;
 typedef struct { int left, top, right, bottom; } RECT_PARAM;
-typedef struct { int nDecodeMode, nLinearRange, nPrintWeight, nMaxDecode, nMaxSearch, bVideoReverse; } DECOPTION_PARAMS;
+typedef struct {
+    int nDecodeMode, nLinearRange, nPrintWeight, nMaxDecode, nMaxSearch, bVideoReverse;
+} DECOPTION_PARAMS;
 typedef struct {
     int nIQType;
     char szSaveFolder[MAX_PATH];
@@ -55,16 +58,30 @@ static int previewing, imaging, session, next_barcode;
 static intptr_t iq_wnd;
 static char iq_data[8192];
 
+/* IMG_Get<F>/IMG_Set<F> of a held settings struct. */
 #define GET_SET(get, set, type, held) \
-    int get(type *p) { if (!p) return 0; pthread_mutex_lock(&lock); *p = held; pthread_mutex_unlock(&lock); return 1; } \
-    int set(const type *p) { if (!p) return 0; pthread_mutex_lock(&lock); held = *p; pthread_mutex_unlock(&lock); return 1; }
+    int get(type *p) \
+    { \
+        if (!p) return 0; \
+        pthread_mutex_lock(&lock); *p = held; pthread_mutex_unlock(&lock); \
+        return 1; \
+    } \
+    int set(const type *p) \
+    { \
+        if (!p) return 0; \
+        pthread_mutex_lock(&lock); held = *p; pthread_mutex_unlock(&lock); \
+        return 1; \
+    }
 
 GET_SET(IMG_CAMGetOption, IMG_CAMSetOption, CAM_PARAMS, cam)
 GET_SET(IMG_GetCenteringWindow, IMG_SetCenteringWindow, RECT_PARAM, centering)
 GET_SET(IMG_GetDecOption, IMG_SetDecOption, DECOPTION_PARAMS, decoption)
 GET_SET(IMG_IQGetOption, IMG_IQSetOption, IQ_PARAMS, iq)
 
-static void put_le(FILE *f, uint32_t v, int bytes) { while (bytes--) { fputc(v & 255, f); v >>= 8; } }
+static void put_le(FILE *f, uint32_t v, int bytes)
+{
+    for (; bytes--; v >>= 8) fputc(v & 255, f);
+}
 static void put_be16(FILE *f, int v) { fputc(v >> 8 & 255, f); fputc(v & 255, f); }
 
 /* A white 24-bit BMP. */
@@ -114,7 +131,7 @@ static int exists(const char *path)
 static int save_image(const char *folder, int mode, const char *name, const char *ext, int w, int h)
 {
     char dir[MAX_PATH * 2], path[MAX_PATH * 3], stamp[32];
-    device_path(folder, dir, sizeof dir);
+    device_path(*folder ? folder : "\\", dir, sizeof dir);
     size_t len = strlen(dir);
     while (len > 1 && dir[len - 1] == '/') dir[--len] = 0;
     for (char *s = dir + 1; *s; s++)
@@ -160,7 +177,8 @@ int IMG_CAMCapture(void)
     CAM_PARAMS p = cam;
     int ok = previewing && p.nResolution >= 0 && p.nResolution <= 2;
     pthread_mutex_unlock(&lock);
-    return ok && save_image(p.szSaveFolder, p.nSaveMode, p.szFileName, p.nSaveFormat == 0 ? "JPG" : "BMP",
+    return ok && save_image(p.szSaveFolder, p.nSaveMode, p.szFileName,
+                            p.nSaveFormat == 0 ? "JPG" : "BMP",
                             sizes[p.nResolution][0], sizes[p.nResolution][1]);
 }
 
@@ -190,7 +208,8 @@ static void *iq_imaging(void *arg)
             found = !strcasecmp(type, want);
         }
         pthread_mutex_unlock(&lock);
-        if (!found || !save_image(p.szSaveFolder, p.nSaveMode, p.szFileName, "BMP", IQ_WIDTH, IQ_HEIGHT))
+        if (!found) continue;
+        if (!save_image(p.szSaveFolder, p.nSaveMode, p.szFileName, "BMP", IQ_WIDTH, IQ_HEIGHT))
             continue;
         pthread_mutex_lock(&lock);
         if (imaging && id == session) {
