@@ -24,7 +24,7 @@ Public Class ImagerTests
 
     <Fact>
     Public Sub CamTest_CapturesWhereTheOptionsSay_OptionsLoadAsSaved()
-        Dim folder = Path.Combine(ImagerDevice.NewDir(), "pictures")
+        Dim dir = ImagerDevice.NewDir()
         Using main As New FMAIN
             main.Show()
             ImagerDevice.OnDialog(Of FCAMTEST)(main, "BN_CAMTEST",
@@ -34,7 +34,7 @@ Public Class ImagerTests
                             Find(Of RadioButton)(opt, "RD_BMP").Checked = True
                             Find(Of NumericUpDown)(opt, "NUD_JPEGQUALITY").Value = 55
                             Find(Of ComboBox)(opt, "CB_RESOLUTION").SelectedIndex = 2
-                            Find(Of TextBox)(opt, "TB_SAVEFOLDER").Text = folder.Replace("/", "\")
+                            Find(Of TextBox)(opt, "TB_SAVEFOLDER").Text = CePath(dir, "pictures")
                             Find(Of ComboBox)(opt, "CB_SAVEMODE").SelectedIndex = 0
                             Assert.False(Find(Of TextBox)(opt, "TB_FILENAME").Enabled)
                             Find(Of ComboBox)(opt, "CB_SAVEMODE").SelectedIndex = 2
@@ -59,7 +59,7 @@ Public Class ImagerTests
                     Click(cam, "BN_CLOSE")
                 End Sub)
         End Using
-        Using image As New Bitmap(Path.Combine(folder, "SHOT.BMP"))
+        Using image As New Bitmap(Path.Combine(dir, "pictures", "SHOT.BMP"))
             Assert.Equal(New Size(160, 120), image.Size)
         End Using
     End Sub
