@@ -78,48 +78,6 @@ GET_SET(IMG_GetCenteringWindow, IMG_SetCenteringWindow, RECT_PARAM, centering)
 GET_SET(IMG_GetDecOption, IMG_SetDecOption, DECOPTION_PARAMS, decoption)
 GET_SET(IMG_IQGetOption, IMG_IQSetOption, IQ_PARAMS, iq)
 
-static void put_le(FILE *f, uint32_t v, int bytes)
-{
-    for (; bytes--; v >>= 8) fputc(v & 255, f);
-}
-static void put_be16(FILE *f, int v) { fputc(v >> 8 & 255, f); fputc(v & 255, f); }
-
-/* A white 24-bit BMP. */
-static void write_bmp(FILE *f, int w, int h)
-{
-    uint32_t stride = ((uint32_t)w * 3 + 3) & ~3u, size = stride * (uint32_t)h;
-    fputs("BM", f);
-    put_le(f, 54 + size, 4); put_le(f, 0, 4); put_le(f, 54, 4);
-    put_le(f, 40, 4); put_le(f, (uint32_t)w, 4); put_le(f, (uint32_t)h, 4);
-    put_le(f, 1, 2); put_le(f, 24, 2); put_le(f, 0, 4); put_le(f, size, 4);
-    put_le(f, 2835, 4); put_le(f, 2835, 4); put_le(f, 0, 4); put_le(f, 0, 4);
-    for (uint32_t i = 0; i < size; i++) fputc(0xFF, f);
-}
-
-/* A grey baseline JPEG of one component: every 8x8 block is "DC difference 0" and "end of
- * block", a one-bit code each in the two one-code Huffman tables. */
-static void write_jpg(FILE *f, int w, int h)
-{
-    static const unsigned char jfif[] = { 0xFF, 0xD8, 0xFF, 0xE0, 0, 16, 'J', 'F', 'I', 'F', 0,
-                                          1, 1, 0, 0, 1, 0, 1, 0, 0 };
-    fwrite(jfif, 1, sizeof jfif, f);
-    fputc(0xFF, f); fputc(0xDB, f); put_be16(f, 67); fputc(0, f);
-    for (int i = 0; i < 64; i++) fputc(1, f);
-    fputc(0xFF, f); fputc(0xC0, f); put_be16(f, 11); fputc(8, f); put_be16(f, h); put_be16(f, w);
-    fputc(1, f); fputc(1, f); fputc(0x11, f); fputc(0, f);
-    for (int t = 0; t < 2; t++) {
-        fputc(0xFF, f); fputc(0xC4, f); put_be16(f, 20); fputc(t << 4, f);
-        for (int i = 0; i < 16; i++) fputc(i == 0, f);
-        fputc(0, f);
-    }
-    fputc(0xFF, f); fputc(0xDA, f); put_be16(f, 8);
-    fputc(1, f); fputc(1, f); fputc(0, f); fputc(0, f); fputc(63, f); fputc(0, f);
-    long bits = 2L * ((w + 7) / 8) * ((h + 7) / 8);
-    for (long i = 0; i < bits / 8; i++) fputc(0, f);
-    if (bits % 8) fputc(0xFF >> (bits % 8), f);
-    fputc(0xFF, f); fputc(0xD9, f);
-}
-
 static int exists(const char *path)
 {
     struct stat st;
@@ -134,9 +92,7 @@ static int save_image(const char *folder, int mode, const char *name, const char
     device_path(*folder ? folder : "\\", dir, sizeof dir);
     size_t len = strlen(dir);
     while (len > 1 && dir[len - 1] == '/') dir[--len] = 0;
-    for (char *s = dir + 1; *s; s++)
-        if (*s == '/') { *s = 0; mkdir(dir, 0755); *s = '/'; }
-    mkdir(dir, 0755);
+    device_make_dirs(dir);
     time_t now = time(NULL);
     strftime(stamp, sizeof stamp, "%Y%m%d_%H%M%S", localtime(&now));
     for (int n = 0;; n++) {
@@ -148,8 +104,8 @@ static int save_image(const char *folder, int mode, const char *name, const char
     }
     FILE *f = fopen(path, "wb");
     if (!f) { fprintf(stderr, "Imager: cannot write %s\n", path); return 0; }
-    if (!strcmp(ext, "JPG")) write_jpg(f, w, h);
-    else write_bmp(f, w, h);
+    if (!strcmp(ext, "JPG")) device_write_jpg(f, w, h);
+    else device_write_bmp(f, w, h);
     return fclose(f) == 0;
 }
 

@@ -1,5 +1,6 @@
 /* Shared helpers of the device stand-ins: where DEVICE_DIR is and how its lines are read. */
 #include "device.h"
+#include <sys/stat.h>
 
 FILE *device_open(const char *name)
 {
@@ -90,4 +91,66 @@ int device_barcode(int index, char *type, size_t type_size, char *data, size_t d
     }
     fclose(f);
     return found;
+}
+
+static void put16(FILE *f, int v) { fputc(v >> 8 & 255, f); fputc(v & 255, f); }
+static void le16(unsigned char *p, uint32_t v) { p[0] = v & 255; p[1] = v >> 8 & 255; }
+static void le32(unsigned char *p, uint32_t v) { le16(p, v & 0xFFFF); le16(p + 2, v >> 16); }
+
+/* A grey baseline JPEG: one component, every 8x8 block DC 0 with no AC, so each block is the
+ * two one-bit codes "DC category 0" and "end of block". */
+int device_write_jpg(FILE *f, int w, int h)
+{
+    static const unsigned char app0[] = { 0xFF, 0xE0, 0, 16, 'J', 'F', 'I', 'F', 0, 1, 1, 0,
+                                          0, 1, 0, 1, 0, 0 };
+    fputc(0xFF, f); fputc(0xD8, f);
+    fwrite(app0, 1, sizeof app0, f);
+    fputc(0xFF, f); fputc(0xDB, f); put16(f, 67); fputc(0, f);
+    for (int i = 0; i < 64; i++) fputc(1, f);
+    fputc(0xFF, f); fputc(0xC0, f); put16(f, 11); fputc(8, f); put16(f, h); put16(f, w);
+    fputc(1, f); fputc(1, f); fputc(0x11, f); fputc(0, f);
+    for (int table = 0; table < 2; table++) {
+        fputc(0xFF, f); fputc(0xC4, f); put16(f, 20); fputc(table << 4, f);
+        fputc(1, f);
+        for (int i = 1; i < 16; i++) fputc(0, f);
+        fputc(0, f);
+    }
+    fputc(0xFF, f); fputc(0xDA, f); put16(f, 8); fputc(1, f); fputc(1, f); fputc(0, f);
+    fputc(0, f); fputc(63, f); fputc(0, f);
+    long bits = 2L * ((w + 7) / 8) * ((h + 7) / 8);
+    for (long i = 0; i < bits / 8; i++) fputc(0, f);
+    if (bits % 8) fputc(0xFF >> (bits % 8), f);
+    fputc(0xFF, f); fputc(0xD9, f);
+    return !ferror(f);
+}
+
+/* A white 1-bit BMP. */
+int device_write_bmp(FILE *f, int w, int h)
+{
+    uint32_t stride = (uint32_t)((w + 31) / 32) * 4, size = stride * (uint32_t)h;
+    unsigned char head[62] = { 'B', 'M' };
+    le32(head + 2, 62 + size);
+    le32(head + 10, 62);
+    le32(head + 14, 40);
+    le32(head + 18, (uint32_t)w);
+    le32(head + 22, (uint32_t)h);
+    le16(head + 26, 1);
+    le16(head + 28, 1);
+    le32(head + 34, size);
+    le32(head + 46, 2);
+    memset(head + 54, 0xFF, 3); /* colour 0 white, colour 1 black */
+    fwrite(head, 1, sizeof head, f);
+    unsigned char *row = calloc(1, stride);
+    for (int y = 0; y < h; y++) fwrite(row, 1, stride, f);
+    free(row);
+    return !ferror(f);
+}
+
+void device_make_dirs(const char *dir)
+{
+    char p[1024];
+    snprintf(p, sizeof p, "%s", dir);
+    for (char *s = p + 1; *s; s++)
+        if (*s == '/') { *s = 0; mkdir(p, 0755); *s = '/'; }
+    mkdir(p, 0755);
 }

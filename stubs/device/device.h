@@ -31,4 +31,10 @@ int device_hex(const char *text, unsigned char *out, int max);
 /* The barcode on line index (0 first) of DEVICE_DIR/barcodes.txt: one a line, the type's
  * name, a space, the data. Returns 0 past the last line. */
 int device_barcode(int index, char *type, size_t type_size, char *data, size_t data_size);
+
+/* Blank placeholder pictures of w x h: a grey JPEG, a white BMP; 0 when the write fails. */
+int device_write_jpg(FILE *f, int w, int h);
+int device_write_bmp(FILE *f, int w, int h);
+/* Makes the folder and every missing folder above it (this machine's path). */
+void device_make_dirs(const char *dir);
 #endif
