@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -8,10 +7,8 @@ Public NotInheritable Class ImagerDevice
 
     ' Points DEVICE_DIR at a new folder whose barcodes.txt holds the given lines; returns it.
     Public Shared Function NewDir(ParamArray barcodes As String()) As String
-        Dim dir = Path.Combine(Path.GetTempPath(), "device-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        File.WriteAllLines(Path.Combine(dir, "barcodes.txt"), barcodes)
-        Environment.SetEnvironmentVariable("DEVICE_DIR", dir)
+        Dim dir = Device.NewDir()
+        Device.Write(dir, "barcodes.txt", barcodes)
         Return dir
     End Function
 
