@@ -373,6 +373,8 @@ namespace CamNetTest
 			else
 				CheckDateTime.Checked = false;
 
+			checkBox_ViewAfterCapturing.Checked = m_bEnableViewer;
+
 			// Brings the save-name field's enabled state in line with the loaded mode.
 			ChangeSaveMode();
 		}

@@ -1356,7 +1356,7 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 					if (Main.SetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_LOCK_TAG,         
 						byData, (uint)byData.Length ) == (uint)EERROR.ER_OK )
 					{
-						Console.WriteLine( "Kill tag finish with no error !!!" );
+						Console.WriteLine( "Lock tag finish with no error !!!" );
 					}
 				}
 				Main.CloseReader( hReader );

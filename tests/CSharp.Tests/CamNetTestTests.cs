@@ -282,6 +282,7 @@ namespace Tests
                     F<TextBox>(d, "textBox_SaveName").Text = "shot";
                 });
                 Menu(form, "StillMenuItemSave");
+                Assert.True(F<bool>(form, "m_bEnableViewer"));
                 Menu(form, "StillMenuItemCapture");
                 Assert.True(File.Exists(dir + "/shot.jpg"));
             }

@@ -1,4 +1,5 @@
 using System;
+using System.IO;
 using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
@@ -195,7 +196,11 @@ namespace Tests
             C<TextBox>("textLockPass").Text = "0A0B0C0D";
             C<ComboBox>("comboLockBank").SelectedIndex = 3;
             C<ComboBox>("comboLockType").SelectedIndex = 3;
+            TextWriter console = Console.Out, output = new StringWriter();
+            Console.SetOut(output);
             Click("buttonLockSet");
+            Console.SetOut(console);
+            Assert.Equal("Lock tag finish with no error !!!", output.ToString().Trim());
             RW("buttonRWWrite", 3, "0", "1", "0A0B0C0D", "FF");
             Assert.Equal("00", RW("buttonRWRead", 3, "0", "1", "0A0B0C0D"));
         }

@@ -217,10 +217,9 @@ namespace Tests
             }
         }
 
-        static Form_Access Access()
+        static Form_Access Access(RFIDUHF uhf = null)
         {
-            RFIDUHF uhf = new RFIDUHF();
-            Assert.Equal(RFIDUHF.RFID_STATUS.RFID_STATUS_OK, uhf.Init());
+            if (uhf == null) Assert.Equal(RFIDUHF.RFID_STATUS.RFID_STATUS_OK, (uhf = new RFIDUHF()).Init());
             Form_Access f = new Form_Access(uhf);
             f.Show();
             return f;
@@ -245,6 +244,13 @@ namespace Tests
                 F<TextBox>(f, "textBox_OffSet").Text = "1";
                 F<TextBox>(f, "textBox_WCnt").Text = "2";
                 Assert.Equal("22223333", ReadTag(f));
+                f.Close();
+                using (Form_Access again = Access(F<RFIDUHF>(f, "_UHFNet")))
+                {
+                    string read = null;
+                    Assert.Empty(Boxes(() => read = ReadTag(again)));
+                    Assert.Equal(Tag1, read);
+                }
             }
         }
 

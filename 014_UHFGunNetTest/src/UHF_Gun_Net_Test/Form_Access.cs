@@ -416,6 +416,7 @@ namespace UHF_Gun_Net_Test
             // Read returns only a status, and the tag words arrive through this callback. The
             // subscription must be in place before the first Read.
             _UHFNet.MessageClass.AccessFunc += new ReceivedMemoryData(OnReceivedData);
+            this.Closed += delegate { _UHFNet.MessageClass.AccessFunc -= new ReceivedMemoryData(OnReceivedData); };
 
             // Item order must follow RFIDTagBank, because Read and Write cast the selected index
             // straight to that enum. Index 1 starts the screen on the EPC bank.
