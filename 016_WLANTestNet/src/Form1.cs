@@ -735,14 +735,14 @@ namespace WLANTestNet
             m_rssi.Text = AP_Info.Rssi.ToString();
             m_rssi.Text = m_rssi.Text + " dBm";
             // Rssi is in dBm and the bar uses 100 + Rssi. For example, -45 dBm fills 55. Any Rssi
-            // of 0 or above is capped at 100.
+            // of 0 or above is capped at 100, and any of -100 or below empties the bar.
             if (100 + AP_Info.Rssi >= 100)
             {
                 progressBar1.Value = 100;
             }
             else
             {
-                progressBar1.Value = 100 + AP_Info.Rssi;
+                progressBar1.Value = Math.Max(0, 100 + AP_Info.Rssi);
             }
 
         }
@@ -982,6 +982,13 @@ namespace WLANTestNet
         remaintime_label1.Visible = true;
         onoff_progressBar.Visible = true;
         onoff_progressBar.Minimum = 0;
+        // A click in the last second stops the countdown still running, and the count starts
+        // again from 0.
+        if (OnOffTimer != null)
+            {
+            OnOffTimer.Dispose();
+            }
+        ProgressValue = 0;
         OnOffTimer = new System.Windows.Forms.Timer();
         OnOffTimer.Tick += new EventHandler(OnPowerEvent);
         OnOffTimer.Interval = 100;
@@ -1135,11 +1142,14 @@ namespace WLANTestNet
 
         private void m_button_Import_Click(object sender, EventArgs e)
         {
-            // If the dialog is cancelled, the import still runs with whatever path is already in
-            // the text box.
+            // If the dialog is cancelled, nothing is imported.
             if (FileDialog2.ShowDialog() == DialogResult.OK)
             {
                 m_filepath.Text = this.FileDialog2.FileName;
+            }
+            else
+            {
+                return;
             }
 
             if (Wlan.ImportConfig(m_filepath.Text) == true)
@@ -1180,11 +1190,14 @@ namespace WLANTestNet
 
         private void m_button_Export_Click(object sender, EventArgs e)
         {
-            // If the dialog is cancelled, the export still writes to the path already in the text
-            // box.
+            // If the dialog is cancelled, nothing is exported.
             if (FileDialog.ShowDialog() == DialogResult.OK)
             {
                 m_filepath.Text = this.FileDialog.FileName;
+            }
+            else
+            {
+                return;
             }
 
             if (Wlan.ExportConfig(m_filepath.Text) == true)
@@ -1225,6 +1238,7 @@ namespace WLANTestNet
                 option = new Password(listView1.FocusedItem.SubItems[0].Text, listView1.FocusedItem.SubItems[1].Text);
 
                 DialogResult result = this.option.ShowDialog();
+                this.option.Dispose();
 
                 if ((result == DialogResult.OK) && (m_password.CompareTo("") != 0))
                 {

@@ -60,6 +60,13 @@ namespace Tests
             Assert.True(seen, button + " opened no dialog");
         }
 
+        // Types the path into a file dialog's file name box and clicks its Save or Open button.
+        static void Choose(Form dialog, string path)
+        {
+            dialog.Controls.OfType<ComboBox>().First(c => c.GetType() == typeof(ComboBox) && c.DropDownStyle == ComboBoxStyle.DropDown).Text = path;
+            dialog.Controls.OfType<Button>().First(b => b.Text == "Save" || b.Text == "Open").PerformClick();
+        }
+
         static string[] Row(ListViewItem item)
         {
             return item.SubItems.Cast<ListViewItem.ListViewSubItem>().Select(s => s.Text.TrimEnd('\0')).ToArray();
@@ -109,6 +116,16 @@ namespace Tests
                 Assert.True(Device.Pump(() => !Wlan.GetPowerStatus()));
                 Get<TabControl>(form, "About").SelectedIndex = 1;
                 Assert.Equal("NOT INSERTED", Status(form, "Status"));
+
+                // Clicked again in the last second, it turns the radio back on with a new countdown.
+                Assert.True(Device.Pump(() => Get<Button>(form, "OnOff").Enabled, 10000));
+                Assert.Equal("1 Second Remaning...", Get<Label>(form, "remaintime_label1").Text);
+                Get<TabControl>(form, "About").SelectedIndex = 0;
+                Get<Button>(form, "OnOff").PerformClick();
+                Assert.True(Device.Pump(() => Get<Label>(form, "remaintime_label1").Text == "7 Second Remaning..."));
+                Assert.True(Get<Panel>(form, "onoff_panel").Visible);
+                Assert.False(Get<Button>(form, "OnOff").Enabled);
+                Assert.True(Wlan.GetPowerStatus());
             }
             finally { Close(form); Wlan.PowerOn(); }
         }
@@ -178,6 +195,9 @@ namespace Tests
                 Device.Write(Environment.GetEnvironmentVariable("DEVICE_DIR"), "networks.txt", "Other -30 0 -");
                 Assert.True(Device.Pump(() => bar.Value == 0));
                 Assert.Equal("0", Get<Label>(form, "m_rssi").Text);
+                Device.Write(Environment.GetEnvironmentVariable("DEVICE_DIR"), "networks.txt", "Yard9 -104 0 -");
+                Assert.True(Device.Pump(() => Get<Label>(form, "m_rssi").Text == "-104 dBm"));
+                Assert.Equal(0, bar.Value);
             }
             finally { Close(form); }
         }
@@ -226,22 +246,26 @@ namespace Tests
                 var path = Get<TextBox>(form, "m_filepath");
                 var result = Get<Label>(form, "m_result");
 
-                path.Text = Path.Combine(dir, "out.sdc");
-                OnDialog(form, "m_button_Export", null);
+                OnDialog(form, "m_button_Export", d => Choose(d, Path.Combine(dir, "out.sdc")));
                 Assert.Equal("Export Success!!", result.Text);
+                Assert.Equal(Path.Combine(dir, "out.sdc"), path.Text);
                 Assert.Contains("Exp1 3 key-exp1", File.ReadAllLines(path.Text));
 
                 Device.Write(dir, "in.sdc", "# WLAN profiles: NAME TYPE KEY", "Imp1 2 abcdefgh", "Imp2 0 -");
-                path.Text = Path.Combine(dir, "in.sdc");
-                OnDialog(form, "m_button_Import", null);
+                OnDialog(form, "m_button_Import", d => Choose(d, Path.Combine(dir, "in.sdc")));
                 Assert.Equal("Import Success!!", result.Text);
                 var profiles = Get<ComboBox>(form, "profiles").Items.Cast<string>();
                 Assert.Contains("Imp1", profiles);
                 Assert.Contains("Imp2", profiles);
 
-                path.Text = Path.Combine(dir, "missing.sdc");
-                OnDialog(form, "m_button_Import", null);
+                Device.Write(dir, "none.sdc", "# WLAN profiles: NAME TYPE KEY");
+                OnDialog(form, "m_button_Import", d => Choose(d, Path.Combine(dir, "none.sdc")));
                 Assert.Equal("Import Fail!!!", result.Text);
+
+                // A cancelled export leaves the file at the path shown as it was.
+                OnDialog(form, "m_button_Export", null);
+                Assert.Equal("Import Fail!!!", result.Text);
+                Assert.Equal(new[] { "# WLAN profiles: NAME TYPE KEY" }, File.ReadAllLines(path.Text));
             }
             finally { Close(form); }
         }
