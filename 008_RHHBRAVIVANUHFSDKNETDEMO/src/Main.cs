@@ -1179,8 +1179,8 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 
 						if (Main.ReadData( hReader, byData, ref nCount ) == (uint)EERROR.ER_OK)
 						{
-							// Every byte of that buffer is formatted, e.g. 0x12 0xAB as "12-AB".
-							textRWData.Text = BitConverter.ToString( byData, 0, byData.Length );
+							// The bytes the reader returned are formatted, e.g. 0x12 0xAB as "12-AB".
+							textRWData.Text = BitConverter.ToString( byData, 0, (int)nCount );
 						}
 					}
 				}
@@ -1219,9 +1219,10 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 					
 					nCount = (uint)System.Convert.ToInt32( textRWNrBytes.Text );
 					byData = objConvertor.StringToHex( textRWData.Text );
+					nCount = Math.Min( nCount, (uint)byData.Length );
 
-					// The count comes from the Nr. Bytes box, not from byData.Length, so the box
-					// and the hex data must agree in size.
+					// The count comes from the Nr. Bytes box, but no more bytes are sent than the
+					// Data box holds.
 					if (Main.WriteData( hReader, byData, nCount ) == (uint)EERROR.ER_OK)
 					{
 						// On success the Data box is rewritten with the bytes that were sent, in

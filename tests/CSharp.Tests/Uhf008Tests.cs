@@ -170,9 +170,12 @@ namespace Tests
         [Fact]
         public void WriteChangesTheBank()
         {
-            Tag("E2801160 00112233");
+            Tag("E2801160 0011223344");
             Assert.Equal("AA-BB", RW("buttonRWWrite", 3, "1", "2", "00000000", "AABB"));
-            Assert.Equal("00-AA-BB-33", RW("buttonRWRead", 3, "0", "4", "00000000"));
+            Assert.Equal("00-AA-BB-33-44", RW("buttonRWRead", 3, "0", "5", "00000000"));
+            // A Nr. Bytes larger than the data writes the data only.
+            Assert.Equal("CC", RW("buttonRWWrite", 3, "2", "3", "00000000", "CC"));
+            Assert.Equal("00-AA-CC-33-44", RW("buttonRWRead", 3, "0", "5", "00000000"));
         }
 
         [Fact]
