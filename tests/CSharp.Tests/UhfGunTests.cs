@@ -99,6 +99,7 @@ namespace Tests
                 Inventory(f);
                 Inventory(f);
                 Assert.Empty(Rows(f));
+                Assert.Equal("Close UHF", result.Text);
                 Click(f, "button_Open");
                 Assert.Equal("Open UHF", result.Text);
                 Inventory(f);
@@ -184,13 +185,18 @@ namespace Tests
         [Fact]
         public void LowBatteryRefusesInventoryAndClosesTheModule()
         {
-            Device.Write(Field(), "uhfbattery.txt", "3.3");
+            string dir = Field();
+            Device.Write(dir, "uhfbattery.txt", "3.3");
             using (Form_Main f = Main())
             {
                 Assert.Equal(new[] { "It need more battery power." }, Boxes(() => Click(f, "button_Start")));
                 Assert.Empty(Rows(f));
                 Assert.False(f.m_bOpen);
                 Assert.Equal("Close UHF", F<Label>(f, "label_Result").Text);
+                Device.Write(dir, "uhfbattery.txt", "3.7");
+                Click(f, "button_Open");
+                Inventory(f);
+                Assert.Equal(2, Rows(f).Count);
             }
         }
 
@@ -214,6 +220,25 @@ namespace Tests
                 Assert.Equal("Open UHF", F<Label>(f, "label_Result").Text);
                 Inventory(f);
                 Assert.Equal(2, Rows(f).Count);
+
+                // A module that fails to open at start is opened when its power comes on.
+                Form_Main g = null;
+                UhfSwitchPower(0);
+                try
+                {
+                    Assert.Equal(new[] { "Rfid Init Error" }, Boxes(() => g = Main()));
+                }
+                finally
+                {
+                    UhfSwitchPower(1);
+                }
+                using (g)
+                {
+                    Assert.True(Device.Pump(() => g.m_bOpen));
+                    Assert.Equal("Open UHF", F<Label>(g, "label_Result").Text);
+                    Inventory(g);
+                    Assert.Equal(2, Rows(g).Count);
+                }
             }
         }
 
@@ -283,6 +308,8 @@ namespace Tests
                 Assert.Equal(new[] { "OnReceivedData: TAG_MEMORYLOCKED" }, Boxes(() => Click(f, "button_Write")));
                 F<TextBox>(f, "textBox_RWPwd").Text = "00000001";
                 Assert.Equal(new[] { "OnReceivedData: MAC_INVALIDPASSWD" }, Boxes(() => Click(f, "button_Write")));
+                F<TextBox>(f, "textBox_RWPwd").Text = "12345678";
+                Assert.Equal(new[] { "OnReceivedData: MAC_INVALIDPASSWD" }, Boxes(() => Click(f, "button_Read")));
                 F<TextBox>(f, "textBox_WCnt").Text = "6";
                 F<TextBox>(f, "textBox_RWPwd").Text = "00000000";
                 Assert.Equal(Tag1, ReadTag(f));
@@ -355,10 +382,15 @@ namespace Tests
             uint power = 0;
             uhf.SetPower(150);
             Form_Antenna f = Config(uhf);
-            F<TextBox>(f, "textBox_Power").Text = "301";
-            Assert.Equal(new[] { "The value must be set from 0 to 300" }, Boxes(() => F<MenuItem>(f, "menuItem_OK").PerformClick()));
+            foreach (string text in new[] { "301", "", "abc" })
+            {
+                F<TextBox>(f, "textBox_Power").Text = text;
+                Assert.Equal(new[] { "The value must be set from 0 to 300" }, Boxes(() => F<MenuItem>(f, "menuItem_OK").PerformClick()));
+                Assert.False(f.IsDisposed);
+            }
             uhf.GetPower(ref power);
             Assert.Equal(150u, power);
+            f.Close();
         }
 
         [Fact]

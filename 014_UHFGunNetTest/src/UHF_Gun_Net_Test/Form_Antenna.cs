@@ -30,10 +30,9 @@ namespace UHF_Gun_Net_Test
             RFIDUHF.RFID_STATUS rfidStatus = new RFIDUHF.RFID_STATUS();
             UInt32 nPower = 0;
 
-            // int.Parse throws on non-numeric text. A negative value wraps on the cast to UInt32
-            // and is rejected by the upper bound. For example, -1 becomes 4294967295. Zero is
-            // rejected too.
-            nPower = (UInt32)int.Parse(textBox_Power.Text);
+            // Empty, non-numeric or negative text leaves nPower at 0, which is rejected like any
+            // value above 300.
+            UInt32.TryParse(textBox_Power.Text, out nPower);
             if (nPower == 0 || nPower > 300)
             {
                 MessageBox.Show("The value must be set from " + 0 + " to " + 300);
@@ -128,10 +127,9 @@ namespace UHF_Gun_Net_Test
         /// </summary>
         private void menuItem_OK_Click(object sender, EventArgs e)
         {
-            // The form closes here even when SetConfig rejected the input or failed, so the
-            // entered values are discarded.
+            // SetConfig closes the form only when both settings were applied, so a rejected or
+            // failed value stays on screen to be corrected.
             SetConfig();
-            Close();
         }
 
         private void menuItem_Cancel_Click(object sender, EventArgs e)

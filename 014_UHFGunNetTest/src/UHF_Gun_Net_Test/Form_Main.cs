@@ -53,11 +53,14 @@ namespace UHF_Gun_Net_Test
                 label_Result.Text = "Rfid Init Error";                
                 MessageBox.Show(label_Result.Text);
             }
+            else
+            {
+                m_bOpen = true;
+            }
             // The handlers are attached whether or not the open above succeeded.
             UHFNet.MessageClass.InventoryFunc += new ReceivedInventory(OnReceivedInventory);
             UHFNet.MessageClass.PowerFunc += new ReceivedPower(OnReceivedPower);
 
-            m_bOpen = true;
             // Lets the form see trigger keys and Enter before the focused text box handles them.
             KeyPreview = true;
             textBox_Emul_Result.Focus();
@@ -300,7 +303,10 @@ namespace UHF_Gun_Net_Test
         {
             Cursor.Current = Cursors.WaitCursor;
 
-            OpenRFID(true);
+            if (OpenRFID(true) == true)
+            {
+                m_bOpen = true;
+            }
 
             Cursor.Current = Cursors.Default;
         }
@@ -310,6 +316,7 @@ namespace UHF_Gun_Net_Test
             Cursor.Current = Cursors.WaitCursor;
 
             OpenRFID(false);
+            m_bOpen = false;
 
             Cursor.Current = Cursors.Default;
         }
