@@ -52,8 +52,9 @@ Partial Public Class FCAMTEST
     End Sub
 
     Private Sub BN_CAMOPTION_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BN_CAMOPTION.Click
-        Dim CamOption As FCAMOPTION = New FCAMOPTION()
-        CamOption.ShowDialog()
+        Using CamOption As FCAMOPTION = New FCAMOPTION()
+            CamOption.ShowDialog()
+        End Using
     End Sub
 
     Private Sub BN_CLOSE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BN_CLOSE.Click

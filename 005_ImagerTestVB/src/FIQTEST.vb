@@ -45,6 +45,7 @@ Public Class FIQTEST
         m_Imager.IQImagingStop()
         dlg = New FIQOPTION
         dlg.ShowDialog()
+        dlg.Dispose()
     End Sub
 
     '---------------------------------------->
