@@ -18,7 +18,8 @@ namespace BluetoothTestNet
 		{
 			DeviceFind = 1,
 			ServiceFind = 2,
-			ConnectionFind = 3
+			ConnectionFind = 3,
+			LocalInfo = 4
 		}
         /// <summary>
         /// 장치 정보 리스트
@@ -639,12 +640,14 @@ namespace BluetoothTestNet
 
                     Cursor.Current = System.Windows.Forms.Cursors.Default;
                 }
+                Marshal.FreeCoTaskMem(pQuery.Service);
 
                 // Rows exist only if at least one generic serial service was found. Otherwise a
                 // placeholder row is shown and Create Connection ends up disabled.
                 if (listView_Info.Items.Count > 0)
                 {
-                    label_State_View.Text = "Service Found";
+                    if (4 == hResult)
+                        label_State_View.Text = "Service Found";
                     button_Create_Connection.Enabled = true;
 
                 }
@@ -841,7 +844,8 @@ namespace BluetoothTestNet
                     listView_Info.Items.Insert(0, pItem);
                 }
 
-                label_State_View.Text = "Connection Found";
+                if (4 == hResult)
+                    label_State_View.Text = "Connection Found";
 
                 button_Open.Enabled = false;
                 button_Device_Find.Enabled = true;
@@ -949,6 +953,7 @@ namespace BluetoothTestNet
         {
             if (g_bBluetoothOpen == true)
             {
+                m_ListType = ListType.LocalInfo;
                 listView_Info.Items.Clear();
 
                 hResult = Bluetooth.FindLocalDevice(ref m_LocalInfo);

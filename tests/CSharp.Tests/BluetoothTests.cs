@@ -190,9 +190,13 @@ namespace Tests
         {
             using (Form form = Open("local 00:1B:7C:10:20:30 123456 Handheld"))
             {
+                Click(form, "button_Device_Find");
                 Click(form, "button_Local_Info");
                 Assert.Equal("Local Information", State(form));
                 Assert.Equal(new[] { "Handheld|00:1B:7C:10:20:30|1193046 (0x123456)" }, Rows(form));
+                // Selecting the adapter's row takes no device from the (empty) device list.
+                Select(form, 0);
+                Assert.Equal("Local Information", State(form));
             }
         }
 
