@@ -335,9 +335,8 @@ namespace CamNet
             byte[] strbuf = new byte[260];
 
             int ret = CAM_GetLastSaveFilePath( strbuf );
-            // The whole buffer is decoded, so the string keeps any trailing NUL characters up to
-            // 130 and needs trimming before use.
-            strFilePath = Encoding.Unicode.GetString( strbuf, 0, 260 );
+            // The path ends at its first NUL character.
+            strFilePath = Encoding.Unicode.GetString( strbuf, 0, 260 ).Split( '\0' )[0];
             // This native call reports success as 0, unlike the other calls, which are read as
             // nonzero is true.
             if ( ret != 0 )

@@ -134,8 +134,12 @@ namespace CamNetTest
             // Waits half a second between setup and starting the preview.
             System.Threading.Thread.Sleep(500);
 
-            // Preview is started even when OpenCam reported failure, because OpenCam only shows a
-            // message and returns.
+            // When OpenCam reported failure only Open is enabled, so the user can try again.
+            if (m_bOpen == false)
+            {
+                ButtonEnable(true, false, false, false, false, false, false, false, false);
+                return;
+            }
             m_Cam.PreviewStart();
             m_bPreviewing = true;
 
@@ -151,7 +155,8 @@ namespace CamNetTest
         private void button_Open_Click(object sender, System.EventArgs e)
         {
             OpenCam();   
-            this.ButtonEnable(false, true, true, false, false, true, false, false, true);
+            if (m_bOpen == true)
+                this.ButtonEnable(false, true, true, false, false, true, false, false, true);
         }
 
         /// <summary>
@@ -360,16 +365,17 @@ namespace CamNetTest
             }
             string szText = "";
 
-            m_nCurrentZoom++;
-            if (m_nCurrentZoom >= nSize)
+            int nZoom = m_nCurrentZoom + 1;
+            if (nZoom >= nSize)
             {    
-                m_nCurrentZoom = 0;
+                nZoom = 0;
             }
 
-            // The caption changes only when the camera accepts the new step; on failure
-            // m_nCurrentZoom has still advanced.
-            if (false == m_Cam.Zoom(m_nCurrentZoom))
+            // The step and caption change only when the camera accepts the new step.
+            if (false == m_Cam.Zoom(nZoom))
                 return;
+
+            m_nCurrentZoom = nZoom;
 
             szText = m_Caption.Zoom[m_Caption.m_nZoom[m_nCurrentZoom]];
             this.button_Zoom.Text = szText;
@@ -455,15 +461,16 @@ namespace CamNetTest
             string[] nTmp = m_Caption.Effect;
             int[] nIndex = m_Caption.m_nEffect;
 
-            string strButton;
+            // As in button_Option_Click, M3 edits white balance and the other models the effect.
+            string strButton = (m_Model == CamNet.MODEL_TYPE.MODEL_TYPE_M3) ? "WB: " : "Effect: ";
             if ( nTmp[nIndex[m_nCurrentEffect++]] == "Incandescent")
             {
                 m_nCurrentEffect = 0;
-                strButton = "WB: " + m_Caption.Effect[m_Caption.m_nEffect[m_nCurrentEffect]];
+                strButton += m_Caption.Effect[m_Caption.m_nEffect[m_nCurrentEffect]];
             }
 
             else
-                strButton = "Effect: " + m_Caption.Effect[m_Caption.m_nEffect[m_nCurrentEffect]];
+                strButton += m_Caption.Effect[m_Caption.m_nEffect[m_nCurrentEffect]];
 
 
             this.button_Effect.Text = strButton;
@@ -646,19 +653,18 @@ namespace CamNetTest
                     break;
                 case CamNet.CAP_STATUS.CAPSTATUS_END:
                     {
-                        // The returned path may carry a trailing NUL and text after it; only the
-                        // part before the first NUL is kept below.
+                        // Only the part of the returned path before a NUL is kept below.
                         string CurPath;
                         m_Cam.GetLastSaveFilePath(out CurPath);
                         if (m_bEXIF == true && m_nCurrentFormat == (int)CamNet.Cam.OUT_FORMAT.TYPE_JPG)
                         { 
-                            int nGenti = 0;     // 검사위치
+                            int nGenti = CurPath.Length;     // 검사위치
 
                             //유니코드에서 반드시 필요한 NULL값의 위치를 저장한다.
                             for (int i = 0; i < CurPath.Length; i++)
                             {
-                                // If no NUL is found nGenti stays 0 and the substring becomes
-                                // empty.
+                                // If no NUL is found nGenti stays at the length and the whole
+                                // path is kept.
                                 if (CurPath[i] == '\0')
                                 {
                                     nGenti = i;

@@ -86,9 +86,9 @@ namespace Tests
             Assert.True(cam.Capture(folder));
             string path;
             Assert.True(cam.GetLastSaveFilePath(out path));
-            Assert.Matches(@"\\Pictures\\IMG_\d{4}\.bmp$", Trim(path));
+            Assert.Matches(@"\\Pictures\\IMG_\d{4}\.bmp$", path);
             Assert.StartsWith(folder, path);
-            using (Image image = Image.FromFile(Path.Combine(dir, "Pictures", Path.GetFileName(Trim(path).Replace('\\', '/')))))
+            using (Image image = Image.FromFile(Path.Combine(dir, "Pictures", Path.GetFileName(path.Replace('\\', '/')))))
                 Assert.Equal(new Size(320, 240), image.Size);
         }
 
@@ -150,7 +150,6 @@ namespace Tests
             Assert.True(cam.Capture(dir));
             string path;
             cam.GetLastSaveFilePath(out path);
-            path = Trim(path);
 
             Cam.ExifInfo e = new Cam.ExifInfo();
             e.TitleName = Path.GetFileName(path);
