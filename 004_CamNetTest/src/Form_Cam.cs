@@ -476,7 +476,7 @@ namespace CamNetTest
 				else
 				{
 					//Preview Start.
-					m_bPreviewOn = true;
+					m_bPreviewOn = false;
 					if(m_Cam.PreviewStart())
 					{
 						m_bWakeUp = false;
@@ -605,7 +605,6 @@ namespace CamNetTest
 			SaveRegCamOption();
 
 			m_CamMessage.RegisterPowerResume(false);
-			Close();
 		}
 
 
@@ -633,7 +632,7 @@ namespace CamNetTest
 					label_Result_Message.Text = "Auto Focusing..";
 					return;
 				case( AF_STATUS.AF_FAIL ):
-					label_Result_Message.Text = "Auto Focusing..OK";
+					label_Result_Message.Text = "Auto Focusing..Fail";
 					return;
 			}
 		}
@@ -866,7 +865,7 @@ namespace CamNetTest
 		
 		private void StillMenuItemClose_Click(object sender, System.EventArgs e)
 		{
-			CameraClose();
+			Close();
 		}
 
 		private void StillMenuItemCapture_Click(object sender, System.EventArgs e)
@@ -938,7 +937,8 @@ namespace CamNetTest
 		{
 			if(!m_bCameraOpen)
 			{
-				CameraOpen(true);
+				if(!CameraOpen(true))
+					return;
 				m_bWakeUp		= false;
 				m_bCameraOpen   = true;
 			}

@@ -367,6 +367,7 @@ namespace CamNetTest
 				checkBox_UseEXIF.Checked = true;
 			else
 				checkBox_UseEXIF.Checked = false;
+			checkBox_Exif_Gps.Enabled = checkBox_UseEXIF.Checked;
 
 			if(m_bDateTime == true)
 				CheckDateTime.Checked = true;

@@ -175,9 +175,13 @@ namespace Tests
         public void CamOpensWithPreviewAndCloseSavesTheOptions()
         {
             Form_Cam form = Qvga();
+            int converts = 0;
+            new CameraMessage().ImagerConvertFunc += () => converts++;
             Assert.NotEqual(0u, cam.GetBufferSize());
             Menu(form, "StillMenuItemClose");
             Assert.True(form.IsDisposed);
+            Device.Pump(() => false, 300);
+            Assert.Equal(1, converts); // the close broadcast is sent once
             Assert.False(cam.PreviewStart());
             using (RegistryKey key = Registry.CurrentUser.OpenSubKey(@"Software\Microsoft\Pictures\Camera\USER"))
                 Assert.Equal(1, key.GetValue("AutoPreview"));
