@@ -248,9 +248,9 @@ namespace RFID_UHF_Net
 
             // Conducted to radiated: power scales by 10^((gain - loss - 2.114) / 10), the dB sum
             // turned into a linear factor. With the default 8 dBi, circular (-3) and 1.5 dB loss
-            // the exponent is 0.1386, factor about 1.376, so 1000 reads as 1375. The cast
-            // truncates toward zero.
-            nRetVal = (int)((double)nRetVal * System.Math.Pow(10.0, ((dGain - dLoss - 2.114) / 10.0)));
+            // the exponent is 0.1386, factor about 1.376, so 1000 reads as 1376. The value is
+            // rounded to the nearest integer.
+            nRetVal = (int)System.Math.Round((double)nRetVal * System.Math.Pow(10.0, ((dGain - dLoss - 2.114) / 10.0)));
 
             return nRetVal;
         }
@@ -278,13 +278,15 @@ namespace RFID_UHF_Net
             }
             dLoss = System.Double.Parse(this.CableLoss.Text, m_UsCultureInfo);
 
-            // Throws FormatException on empty or non-integer text; nothing here catches it.
-            nPower = int.Parse(this.Power.Text, m_UsCultureInfo);
+            // Empty or non-integer text gives -1, which the reader refuses, so the caller reports
+            // the failure.
+            if (!int.TryParse(this.Power.Text, System.Globalization.NumberStyles.Integer, m_UsCultureInfo, out nPower))
+                return -1;
 
             // Exact inverse of CalculatePower1: divides by the same factor, so both methods must
             // keep the same gain, loss and 2.114 terms or the value shown and the value set drift
-            // apart.
-            nPower = (int)((double)nPower / System.Math.Pow(10.0, ((dGain - dLoss - 2.114) / 10.0)));
+            // apart. Both round, so setting the value shown keeps the power it came from.
+            nPower = (int)System.Math.Round((double)nPower / System.Math.Pow(10.0, ((dGain - dLoss - 2.114) / 10.0)));
 
             return nPower;
         }

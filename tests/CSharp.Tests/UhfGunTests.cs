@@ -369,11 +369,18 @@ namespace Tests
             SetPower f = new SetPower(reader);
             f.m_bGlob_circ = true;
             f.Show();
-            Assert.Equal("1375", F<TextBox>(f, "Power").Text);
+            Assert.Equal("1376", F<TextBox>(f, "Power").Text);
+            // Return sets the value shown, which keeps the power it came from; no number fails.
+            Action enter = () => typeof(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic | BindingFlags.Instance)
+                .Invoke(F<TextBox>(f, "Power"), new object[] { new KeyPressEventArgs('\r') });
+            enter();
+            Assert.Equal(1000, reader.GetPower());
+            F<TextBox>(f, "Power").Text = "";
+            Assert.Equal(new[] { "Set Power Fail!" }, Boxes(enter));
             F<TextBox>(f, "Power").Text = "550";
             F<MenuItem>(f, "menuItem_Set").PerformClick();
             Assert.True(f.IsDisposed);
-            Assert.Equal(399, reader.GetPower());
+            Assert.Equal(400, reader.GetPower());
         }
     }
 }
