@@ -64,7 +64,7 @@ namespace RfidTestNet
             label_Memory_Serial.Text = "";
             label_MemoryForm_Status.Text = "";
             textBox_StartBlock.Text = "01";
-            textBox_BlockCount.Text = "02";
+            textBox_BlockCount.Text = textBox_BlockCount.Enabled ? "02" : "01";
             textBox_Memory_Result.Text = "";
         }
         private void button_Memory_Select_Click(object sender, System.EventArgs e)
@@ -214,12 +214,13 @@ namespace RfidTestNet
                     label_MemoryForm_Status.Text = "Result: "+szerr.ToString();
                 }
             }
+            Form_login.Dispose();
         }
 
         private void button_Result_Clear_Click(object sender, System.EventArgs e)
         {
-            // Clear resets the start block and count to "01" and "02", and empties the serial,
-            // status and data fields.
+            // Clear resets the start block and count to "01" and "02" (a locked count stays "01"),
+            // and empties the serial, status and data fields.
             InitControl();
         }
 

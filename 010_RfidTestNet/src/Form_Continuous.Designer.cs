@@ -264,6 +264,11 @@ namespace RfidTestNet
 
                 private void OnPowerResume()
                 {
+                        // Only a continuous read that was running is started again.
+                        if (m_bContinueRead == false)
+                        {
+                                return;
+                        }
                         ContinuousReadStart(false);
                         Thread.Sleep(1000);
                         ContinuousReadStart(true);

@@ -49,6 +49,7 @@ namespace RfidTestNet {
         }
 
         private void Form_Login_Load(object sender, System.EventArgs e) {
+            this.checkBox_Use_Mifare.Checked = m_bMifareUse;
             this.UseMifare(m_bMifareUse);
 
             // The insert order fixes the indexes: "AA" at 0 and "BB" at 1. Index 0 stays selected
@@ -84,13 +85,13 @@ namespace RfidTestNet {
             UseMifare(m_bMifareUse);
         }
 
-        private void LoginOK()
+        private bool LoginOK()
         {
-            // The sector is checked even when Mifare is off. On failure this returns before any
-            // field or m_bOK changes.
+            // The sector is checked even when Mifare is off. On failure this returns false before
+            // any field or m_bOK changes.
             if (textBox_Mifare_Sector.Text.Length != 2) {
                 label_Result.Text = "Input correct sector number";
-                return;
+                return false;
             }
 
             this.m_bOK = true;
@@ -103,6 +104,7 @@ namespace RfidTestNet {
             }
 
             this.m_strKey = this.textBox_LoginKey.Text;
+            return true;
         }
 
         private void button_Login_Click(object sender, System.EventArgs e)
@@ -111,9 +113,10 @@ namespace RfidTestNet {
         }
 
         private void menuItem_OK_Click(object sender, System.EventArgs e) {
-            LoginOK();
-
-            this.Close();
+            // On a wrong sector the form stays open and shows the error.
+            if (LoginOK()) {
+                this.Close();
+            }
         }
 
         private void menuItem_Cancel_Click(object sender, System.EventArgs e) {

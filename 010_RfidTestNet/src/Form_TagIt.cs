@@ -74,15 +74,16 @@ namespace RfidTestNet {
         private void button_Read_Click(object sender, System.EventArgs e) {
             StringBuilder Data = new StringBuilder(512);
 
-            // Only the length is checked. Convert.ToInt32 then reads the text as decimal, so "01"
-            // is block 1 and "12" is block 12.
-            if(textBox_Block.Text.Length != 2)
+            // The text must be two characters that read as a decimal number, so "01" is block 1
+            // and "12" is block 12.
+            int nBlock;
+            if(textBox_Block.Text.Length != 2 || !Int32.TryParse(this.textBox_Block.Text, out nBlock))
             {
                 label_Result.Text = "Input correct data";
                 return;
             }
             if (this.m_TagIt.ReadBlock(
-                Convert.ToInt32(this.textBox_Block.Text), Data)) {
+                nBlock, Data)) {
                 this.m_Common.SoundPlay(m_SoundMode);
                 this.m_Common.SoundPlay(m_VibrationMode);
                 this.textBox_BlockData.Text = Data.ToString();
@@ -95,7 +96,8 @@ namespace RfidTestNet {
         private void button_Write_Click(object sender, System.EventArgs e) {
             StringBuilder Data = new StringBuilder(512);
 
-            if (textBox_Block.Text.Length != 2) {
+            int nBlock;
+            if (textBox_Block.Text.Length != 2 || !Int32.TryParse(this.textBox_Block.Text, out nBlock)) {
                 label_Result.Text = "Input correct data";
                 return;
             }
@@ -103,7 +105,7 @@ namespace RfidTestNet {
             // The block data text is sent as typed. On success the same box is overwritten with
             // whatever the library returned in Data.
             if (this.m_TagIt.WriteBlock(
-                Convert.ToInt32(this.textBox_Block.Text), this.textBox_BlockData.Text, Data)) {
+                nBlock, this.textBox_BlockData.Text, Data)) {
                 this.m_Common.SoundPlay(m_SoundMode);
                 this.m_Common.SoundPlay(m_VibrationMode);
                 this.textBox_BlockData.Text = Data.ToString();

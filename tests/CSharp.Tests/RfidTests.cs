@@ -131,12 +131,19 @@ namespace Tests
         }
 
         [Fact]
-        public void PowerResumeStartsTheContinuousRead()
+        public void PowerResumeRestartsOnlyARunningContinuousRead()
         {
             RFIDCommon rfid = Reader("13.56MHz", TagA);
             using (Form_Continuous form = Show(new Form_Continuous(rfid)))
             {
                 Assert.Equal(1, RfidPowerResume());
+                Device.Pump(() => false, 300);
+                Assert.Null(form.ContReadThread);
+                Assert.Equal("Start", Text(form, "button_Start"));
+                Click(form, "button_Start");
+                System.Threading.Thread first = form.ContReadThread;
+                Assert.Equal(1, RfidPowerResume());
+                Assert.True(Device.Pump(() => form.ContReadThread != first && !first.IsAlive));
                 Assert.True(Device.Pump(() => Get<ListView>(form, "listView_Result").Items.Count == 1));
                 Assert.Equal("Stop", Text(form, "button_Start"));
                 Click(form, "button_Start");
@@ -234,6 +241,20 @@ namespace Tests
                 Assert.Equal("BB", form.m_strKeyType);
                 Assert.True(form.m_bMifareUse);
                 Assert.Equal("Result: Login failed", Login(form, "FFFFFFFFFFFF", "01"));
+                string shown = null;
+                WhenShown<Form_Login>(login =>
+                {
+                    Get<TextBox>(login, "textBox_Mifare_Sector").Text = "1";
+                    Get<MenuItem>(login, "menuItem_OK").PerformClick();
+                    form.BeginInvoke((Action)(() =>
+                    {
+                        if (!login.Visible) return;
+                        shown = Text(login, "label_Result");
+                        Get<MenuItem>(login, "menuItem_Cancel").PerformClick();
+                    }));
+                });
+                Click(form, "button_Memory_Login");
+                Assert.Equal("Input correct sector number", shown);
             }
         }
 
@@ -245,6 +266,8 @@ namespace Tests
             {
                 Assert.False(Get<TextBox>(form, "textBox_BlockCount").Enabled);
                 Assert.Equal("Result: Read Success|05060708", Memory(form, "button_Memory_Read", "01", "01"));
+                Click(form, "button_Result_Clear");
+                Assert.Equal("01", Text(form, "textBox_BlockCount"));
                 bool mifare = true;
                 WhenShown<Form_Login>(login =>
                 {
@@ -296,6 +319,9 @@ namespace Tests
                 Get<TextBox>(form, "textBox_Block").Text = "03";
                 Click(form, "button_Read");
                 Assert.Equal("Result: Read Fail", Text(form, "label_Result"));
+                Get<TextBox>(form, "textBox_Block").Text = "ab";
+                Click(form, "button_Read");
+                Assert.Equal("Input correct data", Text(form, "label_Result"));
             }
         }
 
@@ -308,6 +334,10 @@ namespace Tests
                 Get<TextBox>(form, "textBox_BlockData").Text = "CAFEBABE";
                 Click(form, "button_Write");
                 Assert.Equal("Result: Write Success", Text(form, "label_Result"));
+                Get<TextBox>(form, "textBox_Block").Text = "ab";
+                Click(form, "button_Write");
+                Assert.Equal("Input correct data", Text(form, "label_Result"));
+                Get<TextBox>(form, "textBox_Block").Text = "01";
                 Click(form, "button_Clear");
                 Assert.Equal("||01", Text(form, "label_Result") + "|" + Text(form, "textBox_BlockData") + "|" + Text(form, "textBox_Block"));
                 Click(form, "button_Read");
