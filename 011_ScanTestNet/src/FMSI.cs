@@ -264,10 +264,13 @@ namespace ScanTestNet
             {
                 m_Msi.nCDV = 0;
             }
-            // int.Parse throws on empty or non-numeric text, or on a value outside the int range.
-            // Either throw happens before SetMSI, so nothing is written to the scanner.
-            m_Msi.nMinLen = int.Parse(TB_MINLEN.Text);
-            m_Msi.nMaxLen = int.Parse(TB_MAXLEN.Text);
+            // Empty or non-numeric text, or a value outside the int range, is reported and the
+            // dialog stays open before SetMSI, so nothing is written to the scanner.
+            if (!int.TryParse(TB_MINLEN.Text, out m_Msi.nMinLen) || !int.TryParse(TB_MAXLEN.Text, out m_Msi.nMaxLen))
+            {
+                MessageBox.Show("Input correct length");
+                return;
+            }
 
             m_Scanner.SetMSI(ref m_Msi);
             DialogResult = DialogResult.OK;

@@ -64,10 +64,12 @@ Public Partial Class FCODE25
         m_Code25.bIATA = CB_CODE25_IATA.Checked
         m_Code25.bCDV = CB_CDV.Checked
         m_Code25.bXCD = CB_XCD.Checked
-        ' Int32.Parse throws on empty, non-numeric or out-of-range text, so SetCODE25 is never
-        ' reached and nothing is saved.
-        m_Code25.nMinLen = Int32.Parse(TB_MINLEN.Text)
-        m_Code25.nMaxLen = Int32.Parse(TB_MAXLEN.Text)
+        ' Empty, non-numeric or out-of-range text is reported and the dialog stays open, so
+        ' SetCODE25 is never reached and nothing is saved.
+        If Not Int32.TryParse(TB_MINLEN.Text, m_Code25.nMinLen) OrElse Not Int32.TryParse(TB_MAXLEN.Text, m_Code25.nMaxLen) Then
+            MessageBox.Show("Input correct length")
+            Exit Sub
+        End If
 
         'SET CODE25 PARAMS
         m_Scanner.SetCODE25(m_Code25)

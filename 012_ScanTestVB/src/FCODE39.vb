@@ -58,10 +58,12 @@ Public Class FCODE39
         Else
             m_Code39.nFormat = 0
         End If
-        ' Int32.Parse throws on empty or non-numeric text before SetCODE39 runs, so nothing is
-        ' written to the scanner.
-        m_Code39.nMinLen = Int32.Parse(TB_MINLEN.Text)
-        m_Code39.nMaxLen = Int32.Parse(TB_MAXLEN.Text)
+        ' Empty or non-numeric text is reported and the dialog stays open before SetCODE39 runs,
+        ' so nothing is written to the scanner.
+        If Not Int32.TryParse(TB_MINLEN.Text, m_Code39.nMinLen) OrElse Not Int32.TryParse(TB_MAXLEN.Text, m_Code39.nMaxLen) Then
+            MessageBox.Show("Input correct length")
+            Exit Sub
+        End If
         m_Scanner.SetCODE39(m_Code39)
         ' Setting DialogResult closes the dialog when it is shown modally.
         Me.DialogResult = Windows.Forms.DialogResult.OK

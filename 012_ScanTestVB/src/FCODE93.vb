@@ -25,8 +25,10 @@ Public Partial Class FCODE93
 
     Private Sub BTN_OK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_OK.Click
         m_Code93.bEnable = CB_ENABLE.Checked
-        m_Code93.nMinLen = Int32.Parse(TB_MINLEN.Text)
-        m_Code93.nMaxLen = Int32.Parse(TB_MAXLEN.Text)
+        If Not Int32.TryParse(TB_MINLEN.Text, m_Code93.nMinLen) OrElse Not Int32.TryParse(TB_MAXLEN.Text, m_Code93.nMaxLen) Then
+            MessageBox.Show("Input correct length")
+            Exit Sub
+        End If
 
         'SET CODE93 PARAMS
         m_Scanner.SetCODE93(m_Code93)

@@ -30,101 +30,115 @@ Public Partial Class FSYMOPTION
     ''' </summary>
     Private Sub BN_UPCA_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BN_UPCA.Click
 
-        Dim form As New FUPCA()
-        form.ShowDialog()
+        Using form As New FUPCA()
+            form.ShowDialog()
+        End Using
 
     End Sub
     Private Sub BN_UPCE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BN_UPCE.Click
 
-        Dim form As New FUPCE()
-        form.ShowDialog()
+        Using form As New FUPCE()
+            form.ShowDialog()
+        End Using
 
     End Sub
 
     Private Sub BN_EAN13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BN_EAN13.Click
 
-        Dim form As New FEAN13()
-        form.ShowDialog()
+        Using form As New FEAN13()
+            form.ShowDialog()
+        End Using
 
     End Sub
 
     Private Sub BN_EAN8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BN_EAN8.Click
 
-        Dim form As New FEAN8()
-        form.ShowDialog()
+        Using form As New FEAN8()
+            form.ShowDialog()
+        End Using
 
     End Sub
 
     Private Sub BN_CODE39_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BN_CODE39.Click
 
-        Dim form As New FCODE39()
-        form.ShowDialog()
+        Using form As New FCODE39()
+            form.ShowDialog()
+        End Using
 
     End Sub
 
     Private Sub BN_CODE128_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BN_CODE128.Click
 
 
-        Dim form As New FCODE128()
-        form.ShowDialog()
+        Using form As New FCODE128()
+            form.ShowDialog()
+        End Using
 
     End Sub
 
     Private Sub BN_CODE93_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BN_CODE93.Click
 
 
-        Dim form As New FCODE93()
-        form.ShowDialog()
+        Using form As New FCODE93()
+            form.ShowDialog()
+        End Using
 
     End Sub
 
     Private Sub BN_CODE11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BN_CODE11.Click
 
-        Dim form As New FCODE11()
-        form.ShowDialog()
+        Using form As New FCODE11()
+            form.ShowDialog()
+        End Using
 
     End Sub
 
     Private Sub BN_CODE25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BN_CODE25.Click
 
-        Dim form As New FCODE25()
-        form.ShowDialog()
+        Using form As New FCODE25()
+            form.ShowDialog()
+        End Using
 
     End Sub
 
     Private Sub BN_CODABAR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BN_CODABAR.Click
 
-        Dim form As New FCODABAR()
-        form.ShowDialog()
+        Using form As New FCODABAR()
+            form.ShowDialog()
+        End Using
 
     End Sub
 
     Private Sub BN_KOREAPOST_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BN_KOREAPOST.Click
 
-        Dim form As New FKOREAPOST()
-        form.ShowDialog()
+        Using form As New FKOREAPOST()
+            form.ShowDialog()
+        End Using
 
     End Sub
 
     Private Sub BN_MSI_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BN_MSI.Click
 
-        Dim form As New FMSI()
-        form.ShowDialog()
+        Using form As New FMSI()
+            form.ShowDialog()
+        End Using
 
     End Sub
 
     Private Sub BN_GS1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BN_GS1.Click
 
 
-        Dim form As New FGS1()
-        form.ShowDialog()
+        Using form As New FGS1()
+            form.ShowDialog()
+        End Using
 
     End Sub
 
     Private Sub BN_TELEPEN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BN_TELEPEN.Click
 
-        Dim form As New FTELEPEN()
-        form.ShowDialog()
+        Using form As New FTELEPEN()
+            form.ShowDialog()
+        End Using
 
     End Sub
 

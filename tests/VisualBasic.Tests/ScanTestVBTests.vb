@@ -147,6 +147,19 @@ Public Class ScanTestVBTests
     End Sub
 
     <Fact>
+    Public Sub LengthDialogsReportABadLengthAndStayOpen()
+        SetEngine("IT4000I")
+        For Each dialog As Form In New Form() {New FCODE25(), New FCODE39(), New FCODE93()}
+            Using f As Form = Open(dialog)
+                Find(Of TextBox)(f, "TB_MINLEN").Text = "ab"
+                Dim box As Form = ClickDialog(f, "BTN_OK", Sub(d) d.Close())
+                Assert.Equal("Input correct length", box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+                Assert.Equal(DialogResult.None, f.DialogResult)
+            End Using
+        Next
+    End Sub
+
+    <Fact>
     Public Sub MainFormOpensSymbologyAndOption()
         SetEngine("IT4000I")
         Using main As FSCANTEST = Open(New FSCANTEST())
