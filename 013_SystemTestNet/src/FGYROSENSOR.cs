@@ -112,20 +112,22 @@ namespace SystemTestNet
 
         /// <summary>
         /// Turning the sensor off clears every option, so OK then saves them all as false.
+        /// The boxes are cleared before they are disabled, because clearing one runs the enable
+        /// rules above, which would enable others again.
         /// </summary>
         private void RD_GSENSOROFF_CheckedChanged(object sender, EventArgs e)
         {
             m_GSensor_Params.GsensorEnable = 0;
-            CB_MotionDisplayOff.Enabled = false;
-            CB_MotionDisplayWakeup.Enabled = false;
-            CB_MotionSleepOn.Enabled = false;
-            CB_MotionSleepOnPrevent.Enabled = false;
-            CB_DisplayRotate.Enabled = false;
             CB_DisplayRotate.Checked = false;
             CB_MotionDisplayOff.Checked = false;
             CB_MotionDisplayWakeup.Checked = false;
             CB_MotionSleepOn.Checked = false;
             CB_MotionSleepOnPrevent.Checked = false;
+            CB_MotionDisplayOff.Enabled = false;
+            CB_MotionDisplayWakeup.Enabled = false;
+            CB_MotionSleepOn.Enabled = false;
+            CB_MotionSleepOnPrevent.Enabled = false;
+            CB_DisplayRotate.Enabled = false;
         }
 
         /// <summary>

@@ -273,6 +273,7 @@ namespace Tests
                 {
                     Get<RadioButton>(f, "RD_GSENSOROFF").Checked = true;
                     Assert.False(Get<CheckBox>(f, "CB_MotionDisplayOff").Checked || Get<CheckBox>(f, "CB_DisplayRotate").Enabled);
+                    Assert.False(Get<CheckBox>(f, "CB_MotionSleepOn").Enabled || Get<CheckBox>(f, "CB_MotionSleepOnPrevent").Enabled);
                     Get<Button>(f, "OK").PerformClick();
                 });
                 Sys.GetGSensorValue(out saved);
