@@ -44,7 +44,8 @@ namespace SystemTestNet
 
             #region MAIN SLIDER LEVEL SETTING
             // Main slider scale is 0..10 for MC45_9MM and MC75A, 0..6 for the MC3190/MC67 AIRIFLEX
-            // group, and 0..5 for every other model.
+            // group, and 0..5 for every other model. Every model but MC32N0 holds the level in
+            // reverse, as TB_MAINVOLUME_ValueChanged writes it, so the slider shows Maximum - level.
             if ( this.m_DeviceInfo == SystemNet.MODEL_TYPE.MODEL_MC45_9MM  ||
                  this.m_DeviceInfo == SystemNet.MODEL_TYPE.MODEL_MC75A)
             {
@@ -52,7 +53,7 @@ namespace SystemTestNet
                 this.TB_MAINVOLUME.Minimum = 0;
 
                 this.nVolumeLevel_Cur = this.m_System.GetVolumeLevel();
-                this.TB_MAINVOLUME.Value = this.nVolumeLevel_Cur;
+                this.TB_MAINVOLUME.Value = 10 - this.nVolumeLevel_Cur;
 			}
 			else if ( this.m_DeviceInfo == SystemNet.MODEL_TYPE.MODEL_MC3190_AIRIFLEX ||
 					  this.m_DeviceInfo == SystemNet.MODEL_TYPE.MODEL_MC67_AIRIFLEX_MSP ||
@@ -63,7 +64,7 @@ namespace SystemTestNet
 				this.TB_MAINVOLUME.Minimum = 0;
 
 				this.nVolumeLevel_Cur = this.m_System.GetVolumeLevel();
-				this.TB_MAINVOLUME.Value = this.nVolumeLevel_Cur;
+				this.TB_MAINVOLUME.Value = 6 - this.nVolumeLevel_Cur;
 			}
 			else
             {
@@ -71,7 +72,10 @@ namespace SystemTestNet
                 this.TB_MAINVOLUME.Minimum = 0;
 
                 this.nVolumeLevel_Cur = this.m_System.GetVolumeLevel();
-                this.TB_MAINVOLUME.Value = this.nVolumeLevel_Cur;
+                if (this.m_DeviceInfo == SystemNet.MODEL_TYPE.MODEL_MC32N0_AIRIFLEX)
+                    this.TB_MAINVOLUME.Value = this.nVolumeLevel_Cur;
+                else
+                    this.TB_MAINVOLUME.Value = 5 - this.nVolumeLevel_Cur;
 			}
 			#endregion
 
@@ -101,27 +105,28 @@ namespace SystemTestNet
                 this.TB_PHONEVOLUME.Maximum = 5;
                 this.TB_PHONEVOLUME.Minimum = 0;
                 this.nPhoneVolumeLevel_Cur = this.m_System.GetPhoneVolumeLevel();
-                // Other models hold the phone level in reverse. Device 0 shows as slider 5, device
-                // 2 as slider 3, and device 5 as slider 0. Any value outside 0..5 shows as 3.
+                // Other models hold the phone level on the slider's scale too, as
+                // TB_PHONEVOLUME_ValueChanged writes it: device 2 shows as slider 2. Any value
+                // outside 0..5 shows as 3.
                 switch (nPhoneVolumeLevel_Cur)
                 {
                     case 0:
-                        this.nPhoneVolumeLevel_Cur = 5;
+                        this.nPhoneVolumeLevel_Cur = 0;
                         break;
                     case 1:
-                        this.nPhoneVolumeLevel_Cur = 4;
-                        break;
-                    case 2:
-                        this.nPhoneVolumeLevel_Cur = 3;
-                        break;
-                    case 3:
-                        this.nPhoneVolumeLevel_Cur = 2;
-                        break;
-                    case 4:
                         this.nPhoneVolumeLevel_Cur = 1;
                         break;
+                    case 2:
+                        this.nPhoneVolumeLevel_Cur = 2;
+                        break;
+                    case 3:
+                        this.nPhoneVolumeLevel_Cur = 3;
+                        break;
+                    case 4:
+                        this.nPhoneVolumeLevel_Cur = 4;
+                        break;
                     case 5:
-                        this.nPhoneVolumeLevel_Cur = 0;
+                        this.nPhoneVolumeLevel_Cur = 5;
                         break;
                     default:
                         this.nPhoneVolumeLevel_Cur = 3;

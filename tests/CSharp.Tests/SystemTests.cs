@@ -113,8 +113,10 @@ namespace Tests
                 OnDialog<FVOLUME>(main, "BN_VOLUME", f =>
                 {
                     TrackBar volume = Get<TrackBar>(f, "TB_MAINVOLUME"), phone = Get<TrackBar>(f, "TB_PHONEVOLUME");
-                    volume.Value = 1;
-                    Assert.Equal(4, Sys.GetVolumeLevel());   // the main slider runs opposite to the device
+                    Assert.Equal(3, volume.Value);   // the main slider runs opposite to the device
+                    Assert.Equal(2, phone.Value);
+                    volume.Value = 2;
+                    Assert.Equal(3, Sys.GetVolumeLevel());
                     phone.Value = 4;
                     Assert.Equal(4, Sys.GetPhoneVolumeLevel());
                     Get<Button>(f, "BN_VIBRATEON").PerformClick();
@@ -131,9 +133,9 @@ namespace Tests
         [Fact]
         public void Volume_ScalesAndControlsFollowTheModel()
         {
-            foreach (var (model, max, phone, vibrate, mute) in new[] {
-                ("MODEL_MC75A", 10, false, false, 10), ("MODEL_MC45_9MM", 10, false, true, 10),
-                ("MODEL_MC67_NA_AIRIFLEX_MSP", 6, false, true, 6), ("MODEL_MC32N0_AIRIFLEX", 5, true, true, 0) })
+            foreach (var (model, max, shown, phone, vibrate, mute) in new[] {
+                ("MODEL_MC75A", 10, 9, false, false, 10), ("MODEL_MC45_9MM", 10, 9, false, true, 10),
+                ("MODEL_MC67_NA_AIRIFLEX_MSP", 6, 5, false, true, 6), ("MODEL_MC32N0_AIRIFLEX", 5, 1, true, true, 0) })
             {
                 Model(model);
                 Sys.SetVolumeLevel(1);
@@ -141,6 +143,7 @@ namespace Tests
                     OnDialog<FVOLUME>(main, "BN_VOLUME", f =>
                     {
                         Assert.Equal(max, Get<TrackBar>(f, "TB_MAINVOLUME").Maximum);
+                        Assert.Equal(shown, Get<TrackBar>(f, "TB_MAINVOLUME").Value);   // level 1
                         Assert.Equal(phone, Get<TrackBar>(f, "TB_PHONEVOLUME").Enabled);
                         Assert.Equal(vibrate, Get<Button>(f, "BN_VIBRATEON").Enabled);
                         Get<Button>(f, "BN_VOLUMEMUTE").PerformClick();
