@@ -224,7 +224,7 @@ namespace SystemTestNet
             // label reads NA. Elsewhere the value must fall within the bar's default 0..100 range,
             // or the assignment throws.
             this.PB_BATTERYLIFE.Value = this.stBatteryLife;
-            StringBuilder pvParam = new StringBuilder();
+            StringBuilder pvParam = new StringBuilder(255);
             // Asks for the platform name (SPI_GETPLATFORMTYPE). The trimmed text decides whether
             // the form gets a menu bar.
             SystemParametersInfo(0x101, 0xff, pvParam, false);

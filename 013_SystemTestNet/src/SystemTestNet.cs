@@ -54,7 +54,7 @@ namespace SystemTestNet
 
             this.TB_INFOMATION.Text = m_strVersion;
 
-            StringBuilder szPlatformType = new StringBuilder();
+            StringBuilder szPlatformType = new StringBuilder(255);
             SystemParametersInfo(SPI_GETPLATFORMTYPE, 255, szPlatformType, false);
 			 // Trim removes padding before the compare. Only the PocketPC and SmartPhone platforms
 			 // get an empty MainMenu attached to the form.
@@ -171,41 +171,46 @@ namespace SystemTestNet
 
         /// <summary>
         /// Each test button opens its screen with ShowDialog, which blocks this form until that
-        /// screen closes.
+        /// screen closes, and disposes the screen then.
         /// </summary>
         private void BN_BACKLIGHT_Click(object sender, EventArgs e)
         {
-            FBACKLIGHT form = new FBACKLIGHT();
-
-            form.ShowDialog();
+            using (FBACKLIGHT form = new FBACKLIGHT())
+            {
+                form.ShowDialog();
+            }
         }
 
         private void BN_VOLUME_Click(object sender, EventArgs e)
         {
-            FVOLUME form = new FVOLUME();
-
-            form.ShowDialog();
+            using (FVOLUME form = new FVOLUME())
+            {
+                form.ShowDialog();
+            }
         }
 
         private void BN_POWERCPU_Click(object sender, EventArgs e)
         {
-            FPOWERCPU form = new FPOWERCPU();
-
-            form.ShowDialog();
+            using (FPOWERCPU form = new FPOWERCPU())
+            {
+                form.ShowDialog();
+            }
         }
 
         private void BN_CURRENTSTATUS_Click(object sender, EventArgs e)
         {
-            FSTATUS form = new FSTATUS();
-
-            form.ShowDialog();
+            using (FSTATUS form = new FSTATUS())
+            {
+                form.ShowDialog();
+            }
         }
 
         private void BN_GYROSENSOR_Click(object sender, EventArgs e)
         {
-            FGYROSENSOR form = new FGYROSENSOR();
-
-            form.ShowDialog();
+            using (FGYROSENSOR form = new FGYROSENSOR())
+            {
+                form.ShowDialog();
+            }
         }
     }
 }

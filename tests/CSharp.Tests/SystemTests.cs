@@ -56,7 +56,7 @@ namespace Tests
         }
 
         [Fact]
-        public void MainForm_ShowsVersionsAndTheGyroButtonOnTheNamedModels()
+        public void MainForm_ShowsVersionsAndTheGyroButtonOnTheNamedModels_MenuByWholePlatformName()
         {
             foreach (var (model, gyro) in new[] { ("MODEL_MC3190Z_AIRIFLEX", true), ("MODEL_MC32N0_AIRIFLEX", true), ("MODEL_H20", false) })
             {
@@ -66,6 +66,13 @@ namespace Tests
                     Assert.Equal("SysDLL 2.0\r\nNetDLL Ver : 1.2.5 (20151002)\r\nNetSDK Ver : 1.1.6 (20150205)", Get<TextBox>(main, "TB_INFOMATION").Text);
                     Assert.Equal(gyro, Get<Button>(main, "BN_GyroSensor").Visible);
                 }
+            }
+            // A padded name longer than 16 characters is read whole, then trimmed.
+            Device.Write(Device.NewDir(), "platform.txt", "          SmartPhone");
+            using (var main = Open())
+            {
+                Assert.NotNull(main.Menu);
+                OnDialog<FSTATUS>(main, "BN_CURRENTSTATUS", f => Assert.NotNull(f.Menu));
             }
         }
 
