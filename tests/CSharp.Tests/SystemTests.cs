@@ -56,7 +56,7 @@ namespace Tests
         }
 
         [Fact]
-        public void MainForm_ShowsVersionsAndTheGyroButtonOnTheNamedModels()
+        public void MainForm_ShowsVersionsAndTheGyroButtonOnTheNamedModels_MenuByWholePlatformName()
         {
             foreach (var (model, gyro) in new[] { ("MODEL_MC3190Z_AIRIFLEX", true), ("MODEL_MC32N0_AIRIFLEX", true), ("MODEL_H20", false) })
             {
@@ -66,6 +66,13 @@ namespace Tests
                     Assert.Equal("SysDLL 2.0\r\nNetDLL Ver : 1.2.5 (20151002)\r\nNetSDK Ver : 1.1.6 (20150205)", Get<TextBox>(main, "TB_INFOMATION").Text);
                     Assert.Equal(gyro, Get<Button>(main, "BN_GyroSensor").Visible);
                 }
+            }
+            // A padded name longer than 16 characters is read whole, then trimmed.
+            Device.Write(Device.NewDir(), "platform.txt", "          SmartPhone");
+            using (var main = Open())
+            {
+                Assert.NotNull(main.Menu);
+                OnDialog<FSTATUS>(main, "BN_CURRENTSTATUS", f => Assert.NotNull(f.Menu));
             }
         }
 
@@ -113,8 +120,10 @@ namespace Tests
                 OnDialog<FVOLUME>(main, "BN_VOLUME", f =>
                 {
                     TrackBar volume = Get<TrackBar>(f, "TB_MAINVOLUME"), phone = Get<TrackBar>(f, "TB_PHONEVOLUME");
-                    volume.Value = 1;
-                    Assert.Equal(4, Sys.GetVolumeLevel());   // the main slider runs opposite to the device
+                    Assert.Equal(3, volume.Value);   // the main slider runs opposite to the device
+                    Assert.Equal(2, phone.Value);
+                    volume.Value = 2;
+                    Assert.Equal(3, Sys.GetVolumeLevel());
                     phone.Value = 4;
                     Assert.Equal(4, Sys.GetPhoneVolumeLevel());
                     Get<Button>(f, "BN_VIBRATEON").PerformClick();
@@ -131,9 +140,9 @@ namespace Tests
         [Fact]
         public void Volume_ScalesAndControlsFollowTheModel()
         {
-            foreach (var (model, max, phone, vibrate, mute) in new[] {
-                ("MODEL_MC75A", 10, false, false, 10), ("MODEL_MC45_9MM", 10, false, true, 10),
-                ("MODEL_MC67_NA_AIRIFLEX_MSP", 6, false, true, 6), ("MODEL_MC32N0_AIRIFLEX", 5, true, true, 0) })
+            foreach (var (model, max, shown, phone, vibrate, mute) in new[] {
+                ("MODEL_MC75A", 10, 9, false, false, 10), ("MODEL_MC45_9MM", 10, 9, false, true, 10),
+                ("MODEL_MC67_NA_AIRIFLEX_MSP", 6, 5, false, true, 6), ("MODEL_MC32N0_AIRIFLEX", 5, 1, true, true, 0) })
             {
                 Model(model);
                 Sys.SetVolumeLevel(1);
@@ -141,6 +150,7 @@ namespace Tests
                     OnDialog<FVOLUME>(main, "BN_VOLUME", f =>
                     {
                         Assert.Equal(max, Get<TrackBar>(f, "TB_MAINVOLUME").Maximum);
+                        Assert.Equal(shown, Get<TrackBar>(f, "TB_MAINVOLUME").Value);   // level 1
                         Assert.Equal(phone, Get<TrackBar>(f, "TB_PHONEVOLUME").Enabled);
                         Assert.Equal(vibrate, Get<Button>(f, "BN_VIBRATEON").Enabled);
                         Get<Button>(f, "BN_VOLUMEMUTE").PerformClick();
@@ -273,6 +283,7 @@ namespace Tests
                 {
                     Get<RadioButton>(f, "RD_GSENSOROFF").Checked = true;
                     Assert.False(Get<CheckBox>(f, "CB_MotionDisplayOff").Checked || Get<CheckBox>(f, "CB_DisplayRotate").Enabled);
+                    Assert.False(Get<CheckBox>(f, "CB_MotionSleepOn").Enabled || Get<CheckBox>(f, "CB_MotionSleepOnPrevent").Enabled);
                     Get<Button>(f, "OK").PerformClick();
                 });
                 Sys.GetGSensorValue(out saved);
