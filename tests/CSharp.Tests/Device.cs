@@ -1,11 +1,14 @@
 using System;
+using System.Collections.Generic;
 using System.IO;
+using System.Reflection;
 using System.Threading;
 using System.Windows.Forms;
 
 namespace Tests
 {
-    // Test helpers: a fresh DEVICE_DIR for the device stand-ins, and a message pump.
+    // Test helpers: a fresh DEVICE_DIR for the device stand-ins, a message pump, and the texts of
+    // the message boxes an action shows.
     static class Device
     {
         // Points DEVICE_DIR at a new empty folder and returns it.
@@ -33,6 +36,30 @@ namespace Tests
                 Thread.Sleep(10);
             }
             return done();
+        }
+
+        // Does act, then pumps for a while, closing every message box shown meanwhile; returns
+        // their texts.
+        public static List<string> Boxes(Action act)
+        {
+            List<string> texts = new List<string>();
+            System.Windows.Forms.Timer t = new System.Windows.Forms.Timer { Interval = 20 };
+            t.Tick += (s, e) =>
+            {
+                List<Form> open = new List<Form>();
+                foreach (Form b in Application.OpenForms) open.Add(b);
+                foreach (Form b in open)
+                    if (b.GetType().Name == "MessageBoxForm")
+                    {
+                        texts.Add((string)b.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(b));
+                        b.Close();
+                    }
+            };
+            t.Start();
+            act();
+            Pump(() => false, 300);
+            t.Stop();
+            return texts;
         }
     }
 }

@@ -25,20 +25,6 @@ namespace Tests
             Get<Button>(form, name).PerformClick();
         }
 
-        // Clicks the button and returns the text of the message box it shows, closing the box.
-        static string Message(Form form, string name)
-        {
-            string text = null;
-            form.BeginInvoke((Action)delegate
-            {
-                Form box = Application.OpenForms[Application.OpenForms.Count - 1];
-                text = (string)box.GetType().GetField("msgbox_text", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(box);
-                box.Close();
-            });
-            Click(form, name);
-            return text;
-        }
-
         static void Engine(string name)
         {
             Device.Write(Device.NewDir(), "engine.txt", name);
@@ -136,7 +122,7 @@ namespace Tests
                 Get<RadioButton>(f, "RD_MOD1010").Checked = true;
                 Click(f, "BTN_CANCEL");
                 Get<TextBox>(f, "TB_MAXLEN").Text = "";
-                Assert.Equal("Input correct length", Message(f, "BTN_OK"));
+                Assert.Equal(new[] { "Input correct length" }, Device.Boxes(() => Click(f, "BTN_OK")));
             }
             MSI_PARAMS msi;
             new Scanner().GetMSI(out msi);

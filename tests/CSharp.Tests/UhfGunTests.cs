@@ -55,30 +55,6 @@ namespace Tests
             return rows;
         }
 
-        // Does act, then pumps for a while, closing every message box shown meanwhile; returns
-        // their texts.
-        static List<string> Boxes(Action act)
-        {
-            List<string> texts = new List<string>();
-            Timer t = new Timer { Interval = 20 };
-            t.Tick += (s, e) =>
-            {
-                List<Form> open = new List<Form>();
-                foreach (Form b in Application.OpenForms) open.Add(b);
-                foreach (Form b in open)
-                    if (b.GetType().Name == "MessageBoxForm")
-                    {
-                        texts.Add(F<string>(b, "msgbox_text"));
-                        b.Close();
-                    }
-            };
-            t.Start();
-            act();
-            Device.Pump(() => false, 300);
-            t.Stop();
-            return texts;
-        }
-
         static string Inventory(Form_Main f)
         {
             Click(f, "button_Start");
@@ -189,7 +165,7 @@ namespace Tests
             Device.Write(dir, "uhfbattery.txt", "3.3");
             using (Form_Main f = Main())
             {
-                Assert.Equal(new[] { "It need more battery power." }, Boxes(() => Click(f, "button_Start")));
+                Assert.Equal(new[] { "It need more battery power." }, Device.Boxes(() => Click(f, "button_Start")));
                 Assert.Empty(Rows(f));
                 Assert.False(f.m_bOpen);
                 Assert.Equal("Close UHF", F<Label>(f, "label_Result").Text);
@@ -226,7 +202,7 @@ namespace Tests
                 UhfSwitchPower(0);
                 try
                 {
-                    Assert.Equal(new[] { "Rfid Init Error" }, Boxes(() => g = Main()));
+                    Assert.Equal(new[] { "Rfid Init Error" }, Device.Boxes(() => g = Main()));
                 }
                 finally
                 {
@@ -273,7 +249,7 @@ namespace Tests
                 using (Form_Access again = Access(F<RFIDUHF>(f, "_UHFNet")))
                 {
                     string read = null;
-                    Assert.Empty(Boxes(() => read = ReadTag(again)));
+                    Assert.Empty(Device.Boxes(() => read = ReadTag(again)));
                     Assert.Equal(Tag1, read);
                 }
             }
@@ -288,7 +264,7 @@ namespace Tests
                 F<TextBox>(f, "textBox_OffSet").Text = "4";
                 F<TextBox>(f, "textBox_WCnt").Text = "2";
                 F<TextBox>(f, "textBox_Write_Data").Text = "ABCD0123";
-                Assert.Equal(new[] { "OnReceivedData: TAG_SUCCESS" }, Boxes(() => Click(f, "button_Write")));
+                Assert.Equal(new[] { "OnReceivedData: TAG_SUCCESS" }, Device.Boxes(() => Click(f, "button_Write")));
                 Assert.Equal("ABCD0123", ReadTag(f));
                 Click(f, "button_Read_Clear");
                 Assert.Equal("", F<TextBox>(f, "textBox_Read_Data").Text + F<TextBox>(f, "textBox_Write_Data").Text);
@@ -302,14 +278,14 @@ namespace Tests
             using (Form_Access f = Access())
             {
                 F<ComboBox>(f, "comboBox_Lock_EPC").SelectedIndex = (int)RFIDUHF.RFIDLockPermission.PERMISSION_ALWAYS_NOT_ACCESSIBLE;
-                Assert.Equal(new[] { "OnReceivedData: TAG_SUCCESS" }, Boxes(() => Click(f, "button_Lock")));
+                Assert.Equal(new[] { "OnReceivedData: TAG_SUCCESS" }, Device.Boxes(() => Click(f, "button_Lock")));
                 F<TextBox>(f, "textBox_WCnt").Text = "1";
                 F<TextBox>(f, "textBox_Write_Data").Text = "0000";
-                Assert.Equal(new[] { "OnReceivedData: TAG_MEMORYLOCKED" }, Boxes(() => Click(f, "button_Write")));
+                Assert.Equal(new[] { "OnReceivedData: TAG_MEMORYLOCKED" }, Device.Boxes(() => Click(f, "button_Write")));
                 F<TextBox>(f, "textBox_RWPwd").Text = "00000001";
-                Assert.Equal(new[] { "OnReceivedData: MAC_INVALIDPASSWD" }, Boxes(() => Click(f, "button_Write")));
+                Assert.Equal(new[] { "OnReceivedData: MAC_INVALIDPASSWD" }, Device.Boxes(() => Click(f, "button_Write")));
                 F<TextBox>(f, "textBox_RWPwd").Text = "12345678";
-                Assert.Equal(new[] { "OnReceivedData: MAC_INVALIDPASSWD" }, Boxes(() => Click(f, "button_Read")));
+                Assert.Equal(new[] { "OnReceivedData: MAC_INVALIDPASSWD" }, Device.Boxes(() => Click(f, "button_Read")));
                 F<TextBox>(f, "textBox_WCnt").Text = "6";
                 F<TextBox>(f, "textBox_RWPwd").Text = "00000000";
                 Assert.Equal(Tag1, ReadTag(f));
@@ -322,9 +298,9 @@ namespace Tests
             Field();
             using (Form_Access f = Access())
             {
-                Assert.Equal(new[] { "OnReceivedData: MAC_INVALIDPASSWD" }, Boxes(() => Click(f, "button_Kill")));
+                Assert.Equal(new[] { "OnReceivedData: MAC_INVALIDPASSWD" }, Device.Boxes(() => Click(f, "button_Kill")));
                 F<TextBox>(f, "textBox_Kill_Pwd").Text = "12345678";
-                Assert.Equal(new[] { "OnReceivedData: TAG_SUCCESS" }, Boxes(() => Click(f, "button_Kill")));
+                Assert.Equal(new[] { "OnReceivedData: TAG_SUCCESS" }, Device.Boxes(() => Click(f, "button_Kill")));
                 Assert.Equal(Tag2, ReadTag(f));
             }
         }
@@ -385,7 +361,7 @@ namespace Tests
             foreach (string text in new[] { "301", "", "abc" })
             {
                 F<TextBox>(f, "textBox_Power").Text = text;
-                Assert.Equal(new[] { "The value must be set from 0 to 300" }, Boxes(() => F<MenuItem>(f, "menuItem_OK").PerformClick()));
+                Assert.Equal(new[] { "The value must be set from 0 to 300" }, Device.Boxes(() => F<MenuItem>(f, "menuItem_OK").PerformClick()));
                 Assert.False(f.IsDisposed);
             }
             uhf.GetPower(ref power);
@@ -408,7 +384,7 @@ namespace Tests
             enter();
             Assert.Equal(1000, reader.GetPower());
             F<TextBox>(f, "Power").Text = "";
-            Assert.Equal(new[] { "Set Power Fail!" }, Boxes(enter));
+            Assert.Equal(new[] { "Set Power Fail!" }, Device.Boxes(enter));
             F<TextBox>(f, "Power").Text = "550";
             F<MenuItem>(f, "menuItem_Set").PerformClick();
             Assert.True(f.IsDisposed);
