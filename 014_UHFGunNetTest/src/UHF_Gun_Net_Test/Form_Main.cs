@@ -263,7 +263,7 @@ namespace UHF_Gun_Net_Test
                 listView_Result.Items.Insert(0, itm);
                 if (m_bSoundPlay == true)
                 {
-                    UHFNet.Sound("\\Windows\\voicbeep.wav", 0, 131073);
+                    UHFNet.Sound("\\Windows\\voicbeep.wav", 0, (int)(RFIDUHF.SND.SND_FILENAME | RFIDUHF.SND.SND_ASYNC));
                 }
             }
 
