@@ -530,7 +530,7 @@ namespace UHF_Gun_Net_Test
             // Each word takes 4 hex characters of the write text, so the text must hold at least 4
             // x count characters. Example: "1234ABCD" with count 2 gives 0x1234 and 0xABCD, and
             // any characters after that are not used.
-            for (int i = 0; i < (uint)Convert.ToUInt32(textBox_WCnt.Text); i++)
+            for (int i = 0; i < Convert.ToUInt32(textBox_WCnt.Text); i++)
             {
                 tmp_array[i] = Convert.ToUInt16(tmp_data.Substring(i * 4, 4), 16);
             }
