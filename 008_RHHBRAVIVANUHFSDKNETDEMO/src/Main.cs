@@ -468,7 +468,7 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			this.buttonGetSettings.Size = new System.Drawing.Size(72, 20);
 			this.buttonGetSettings.TabIndex = 9;
 			this.buttonGetSettings.Text = "Get";
-			this.buttonGetSettings.Click += new System.EventHandler(this.buttonGetFreq_Click);
+			this.buttonGetSettings.Click += new System.EventHandler(this.buttonGetSettings_Click);
 			// 
 			// buttonSetFreq
 			// 
@@ -912,7 +912,7 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			Main.CloseReader( hReader );
 		}
 
-		private void buttonGetFreq_Click(object sender, System.EventArgs e)
+		private void buttonGetSettings_Click(object sender, System.EventArgs e)
 		{
 			IntPtr hReader;
 			byte[] byData;
@@ -990,7 +990,7 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			Freq.arrFreq = new uint[16];
                 
 			// Every item in the combo is sent, not only the selected one. The items are the
-			// decimal strings written by buttonGetFreq_Click, which Convert.ToUInt32 reads back.
+			// decimal strings written by buttonGetSettings_Click, which Convert.ToUInt32 reads back.
 			foreach(string Item in comboSetFreq.Items)
 			{
 				Freq.arrFreq[Freq.bFreq++] = Convert.ToUInt32( Item );
