@@ -50,7 +50,7 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			ER_NO_TAG = 0x21,					// error no tag
 			ER_WRONG_ANTENA = 0x22,				// error antena
 			ER_OTHER_ERROR = 0x23,				// error other error (deviceerror)
-			ER_UNKNOWN = unchecked((int)-1)		// unknown error
+			ER_UNKNOWN = -1						// unknown error
 		}
 		/*==============================================================================*/
 		public enum EREADER_FEATURE : int	// features for GetReaderCaps & SetReaderCaps
@@ -853,7 +853,7 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			// One 200-byte buffer serves every query below. Each reply is only read up to the
 			// nCount it returns.
 			byData = new byte[200];
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_SERIAL_NUMER, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
@@ -865,35 +865,35 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			// GetReaderCaps leaves the reply length in nCount, so nCount is reset to the full 200
 			// before each query. Otherwise the next query would get the previous reply's length as
 			// its capacity.
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_READER_TYPE, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
 				textInfoReaderType.Text = BitConverter.ToString( byData, 0, (int)nCount );
 			}
 
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_HARDWARE_REV, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
 				textInfoHardwareRev.Text = BitConverter.ToString( byData, 0, (int)nCount );
 			}
 
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_SOFTWARE_REV, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
 				textInfoSoftwareRev.Text = BitConverter.ToString( byData, 0, (int)nCount );
 			}
 
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_BOOTLOADER_REV, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
 				textInfoBootLoader.Text = BitConverter.ToString( byData, 0, (int)nCount );
 			}
 
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_CURRENT_STATE, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
@@ -921,9 +921,9 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			hReader = Main.OpenReader();
 
 			byData = new byte[200];
-			nCount = (uint)200;
+			nCount = 200;
 
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_ATTENUATION, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
@@ -934,12 +934,12 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 
 				// Minimum and Maximum are set before Value because NumericUpDown throws
 				// ArgumentOutOfRangeException for a value outside its range.
-				numericSetAttenuation.Minimum = (decimal)0;
-				numericSetAttenuation.Maximum = (decimal)Attenuation.shMaxAttenuation;
-				numericSetAttenuation.Value = (decimal)Attenuation.shAttenuation;
+				numericSetAttenuation.Minimum = 0;
+				numericSetAttenuation.Maximum = Attenuation.shMaxAttenuation;
+				numericSetAttenuation.Value = Attenuation.shAttenuation;
 			}
 
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_SENSITIVITY, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
@@ -948,12 +948,12 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 
 				Sens = objConvertor.GetSensivity( byData );
 
-				numericSetSensivity.Maximum = (decimal)Sens.shMinSensivity;
-				numericSetSensivity.Minimum = (decimal)Sens.shMaxSensivity;
-				numericSetSensivity.Value = (decimal)Sens.shSensivity;
+				numericSetSensivity.Maximum = Sens.shMinSensivity;
+				numericSetSensivity.Minimum = Sens.shMaxSensivity;
+				numericSetSensivity.Value = Sens.shSensivity;
 			}
 
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_FREQUENCY, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
@@ -1072,7 +1072,7 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			hReader = Main.OpenReader();
 
 			byData = new byte[200];
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_CARD, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
@@ -1109,7 +1109,7 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			hReader = Main.OpenReader();
 
 			byData = new byte[200];
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_CARD, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
