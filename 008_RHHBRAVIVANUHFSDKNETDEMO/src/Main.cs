@@ -1076,7 +1076,6 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_CARD, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
-				Convertor objConvertor = new Convertor();
 				int nPos = 1;
 
 				// The ERD_CARD reply starts with a tag count. Each tag follows as one length byte
@@ -1113,7 +1112,6 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_CARD, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
-				Convertor objConvertor = new Convertor();
 				int nPos = 1;
 
 				for (uint i = 0; i < byData[0]; i++)
