@@ -50,7 +50,7 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			ER_NO_TAG = 0x21,					// error no tag
 			ER_WRONG_ANTENA = 0x22,				// error antena
 			ER_OTHER_ERROR = 0x23,				// error other error (deviceerror)
-			ER_UNKNOWN = unchecked((int)-1)		// unknown error
+			ER_UNKNOWN = -1						// unknown error
 		}
 		/*==============================================================================*/
 		public enum EREADER_FEATURE : int	// features for GetReaderCaps & SetReaderCaps
@@ -468,7 +468,7 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			this.buttonGetSettings.Size = new System.Drawing.Size(72, 20);
 			this.buttonGetSettings.TabIndex = 9;
 			this.buttonGetSettings.Text = "Get";
-			this.buttonGetSettings.Click += new System.EventHandler(this.buttonGetFreq_Click);
+			this.buttonGetSettings.Click += new System.EventHandler(this.buttonGetSettings_Click);
 			// 
 			// buttonSetFreq
 			// 
@@ -853,7 +853,7 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			// One 200-byte buffer serves every query below. Each reply is only read up to the
 			// nCount it returns.
 			byData = new byte[200];
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_SERIAL_NUMER, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
@@ -865,35 +865,35 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			// GetReaderCaps leaves the reply length in nCount, so nCount is reset to the full 200
 			// before each query. Otherwise the next query would get the previous reply's length as
 			// its capacity.
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_READER_TYPE, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
 				textInfoReaderType.Text = BitConverter.ToString( byData, 0, (int)nCount );
 			}
 
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_HARDWARE_REV, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
 				textInfoHardwareRev.Text = BitConverter.ToString( byData, 0, (int)nCount );
 			}
 
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_SOFTWARE_REV, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
 				textInfoSoftwareRev.Text = BitConverter.ToString( byData, 0, (int)nCount );
 			}
 
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_BOOTLOADER_REV, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
 				textInfoBootLoader.Text = BitConverter.ToString( byData, 0, (int)nCount );
 			}
 
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_CURRENT_STATE, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
@@ -912,7 +912,7 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			Main.CloseReader( hReader );
 		}
 
-		private void buttonGetFreq_Click(object sender, System.EventArgs e)
+		private void buttonGetSettings_Click(object sender, System.EventArgs e)
 		{
 			IntPtr hReader;
 			byte[] byData;
@@ -921,9 +921,9 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			hReader = Main.OpenReader();
 
 			byData = new byte[200];
-			nCount = (uint)200;
+			nCount = 200;
 
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_ATTENUATION, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
@@ -934,12 +934,12 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 
 				// Minimum and Maximum are set before Value because NumericUpDown throws
 				// ArgumentOutOfRangeException for a value outside its range.
-				numericSetAttenuation.Minimum = (decimal)0;
-				numericSetAttenuation.Maximum = (decimal)Attenuation.shMaxAttenuation;
-				numericSetAttenuation.Value = (decimal)Attenuation.shAttenuation;
+				numericSetAttenuation.Minimum = 0;
+				numericSetAttenuation.Maximum = Attenuation.shMaxAttenuation;
+				numericSetAttenuation.Value = Attenuation.shAttenuation;
 			}
 
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_SENSITIVITY, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
@@ -948,12 +948,12 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 
 				Sens = objConvertor.GetSensivity( byData );
 
-				numericSetSensivity.Maximum = (decimal)Sens.shMinSensivity;
-				numericSetSensivity.Minimum = (decimal)Sens.shMaxSensivity;
-				numericSetSensivity.Value = (decimal)Sens.shSensivity;
+				numericSetSensivity.Maximum = Sens.shMinSensivity;
+				numericSetSensivity.Minimum = Sens.shMaxSensivity;
+				numericSetSensivity.Value = Sens.shSensivity;
 			}
 
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_FREQUENCY, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
@@ -990,7 +990,7 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			Freq.arrFreq = new uint[16];
                 
 			// Every item in the combo is sent, not only the selected one. The items are the
-			// decimal strings written by buttonGetFreq_Click, which Convert.ToUInt32 reads back.
+			// decimal strings written by buttonGetSettings_Click, which Convert.ToUInt32 reads back.
 			foreach(string Item in comboSetFreq.Items)
 			{
 				Freq.arrFreq[Freq.bFreq++] = Convert.ToUInt32( Item );
@@ -1072,11 +1072,10 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			hReader = Main.OpenReader();
 
 			byData = new byte[200];
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_CARD, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
-				Convertor objConvertor = new Convertor();
 				int nPos = 1;
 
 				// The ERD_CARD reply starts with a tag count. Each tag follows as one length byte
@@ -1109,11 +1108,10 @@ namespace R_HH_BRAVIVAN_UHF_SDK.NET_DEMO
 			hReader = Main.OpenReader();
 
 			byData = new byte[200];
-			nCount = (uint)200;
+			nCount = 200;
 			if (Main.GetReaderCaps( hReader, (uint)Main.EREADER_FEATURE.ERD_CARD, byData, ref nCount ) 
 				== (uint)EERROR.ER_OK )
 			{
-				Convertor objConvertor = new Convertor();
 				int nPos = 1;
 
 				for (uint i = 0; i < byData[0]; i++)
