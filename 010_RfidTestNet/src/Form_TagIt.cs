@@ -22,7 +22,7 @@ namespace RfidTestNet {
         private System.Windows.Forms.TextBox textBox_BlockData;
         private System.Windows.Forms.Label label_Result;
         private System.Windows.Forms.Panel panel1;
-        private System.Windows.Forms.Label label_PayPass_Title;
+        private System.Windows.Forms.Label label_TagIt_Title;
 
         private System.ComponentModel.IContainer components;
 
@@ -150,7 +150,7 @@ namespace RfidTestNet {
             this.textBox_BlockData = new System.Windows.Forms.TextBox();
             this.label_Result = new System.Windows.Forms.Label();
             this.panel1 = new System.Windows.Forms.Panel();
-            this.label_PayPass_Title = new System.Windows.Forms.Label();
+            this.label_TagIt_Title = new System.Windows.Forms.Label();
             this.panel1.SuspendLayout();
             this.SuspendLayout();
             // 
@@ -249,14 +249,14 @@ namespace RfidTestNet {
             this.panel1.Name = "panel1";
             this.panel1.Size = new System.Drawing.Size(235, 126);
             // 
-            // label_PayPass_Title
+            // label_TagIt_Title
             // 
-            this.label_PayPass_Title.Font = new System.Drawing.Font("Tahoma", 13F, System.Drawing.FontStyle.Bold);
-            this.label_PayPass_Title.Location = new System.Drawing.Point(0, -1);
-            this.label_PayPass_Title.Name = "label_PayPass_Title";
-            this.label_PayPass_Title.Size = new System.Drawing.Size(240, 25);
-            this.label_PayPass_Title.Text = "TagIt Tag";
-            this.label_PayPass_Title.TextAlign = System.Drawing.ContentAlignment.TopCenter;
+            this.label_TagIt_Title.Font = new System.Drawing.Font("Tahoma", 13F, System.Drawing.FontStyle.Bold);
+            this.label_TagIt_Title.Location = new System.Drawing.Point(0, -1);
+            this.label_TagIt_Title.Name = "label_TagIt_Title";
+            this.label_TagIt_Title.Size = new System.Drawing.Size(240, 25);
+            this.label_TagIt_Title.Text = "TagIt Tag";
+            this.label_TagIt_Title.TextAlign = System.Drawing.ContentAlignment.TopCenter;
             // 
             // Form_TagIt
             // 
@@ -265,7 +265,7 @@ namespace RfidTestNet {
             this.AutoScroll = true;
             this.ClientSize = new System.Drawing.Size(240, 268);
             this.Controls.Add(this.label_Result);
-            this.Controls.Add(this.label_PayPass_Title);
+            this.Controls.Add(this.label_TagIt_Title);
             this.Controls.Add(this.panel1);
             this.Menu = this.mainMenu1;
             this.Name = "Form_TagIt";
