@@ -198,7 +198,7 @@ namespace RfidTestNet
 
                 //RFID API 호출하는 곳
                 string strNetResult = "";
-                strNetResult = m_Rfid.LoginTag( strReturn ).ToString();
+                strNetResult = m_Rfid.LoginTag( strReturn );
 
 
                 // A reply starting with 'L' or 'l' counts as a successful login. Any other reply

@@ -318,8 +318,7 @@ namespace RfidTestNet
 
                         comboBox_TagType.SelectedIndex = m_Rfid.GetTagType();
 
-                        SOUND_MODE sm = m_SoundMode;
-                        switch (sm)
+                        switch (m_SoundMode)
                         {
                                 case SOUND_MODE.SILENT:
                                         radioButton_Sound_None.Checked = true;
