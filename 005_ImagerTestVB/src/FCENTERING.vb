@@ -14,11 +14,11 @@ Partial Public Class FCENTERING
     Private m_Imager As Imager
     Private m_Rect As RECT_PARAM
 
-    Public m_strVersion As String
+    Public m_strCenteringInfo As String
 
     Private Sub FCENTERING_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        m_strVersion = "Rectangular image region of which at least part of the decoded symbol must overlap to be considered a valid decode." & vbCrLf & " The Validated Range:" & vbCrLf & "Left Range : 0 -375" & vbCrLf & "   Right Range : 376 - 751" & vbCrLf & "  Top Range : 0 - 239 " & vbCrLf & " Bottom Range: 240 - 479"
-        TB_CENTERINGINFO.Text = m_strVersion
+        m_strCenteringInfo = "Rectangular image region of which at least part of the decoded symbol must overlap to be considered a valid decode." & vbCrLf & " The Validated Range:" & vbCrLf & "Left Range : 0 -375" & vbCrLf & "   Right Range : 376 - 751" & vbCrLf & "  Top Range : 0 - 239 " & vbCrLf & " Bottom Range: 240 - 479"
+        TB_CENTERINGINFO.Text = m_strCenteringInfo
 
         ' The window is read into m_Rect and shown; NumericUpDown.Value throws if a side lies
         ' outside the designer range of 0 to 1000.
