@@ -496,7 +496,6 @@ namespace BluetoothTestNet
                 // Called on every path, including when the first call did not return 1.
                 Bluetooth.FindDeviceClose(phFind);
 
-                int nCount = m_DeviceItem.Count;
                 string sMACAddr, sItem;
 
                 // Traverse List
@@ -828,8 +827,6 @@ namespace BluetoothTestNet
                     // they were.
                     return;
                 }
-
-                int nCount = m_ConnectionItem.Count;
 
                 // Traverse List
                 for (int i = m_ConnectionItem.Count - 1; i >= 0; i--)
