@@ -1049,7 +1049,7 @@ namespace WLANTestNet
         // 9 s and 8000 about 8 s. The remaining-time text changes once per whole second. For
         // example, with Maximum 9000 and ProgressValue 8000 it shows 1 and re-enables the power
         // button.
-        if ((double)(ProgressValue % 1000) == 0)
+        if ((ProgressValue % 1000) == 0)
             {
             remaintime_label1.Text = "" + ((onoff_progressBar.Maximum - ProgressValue) / 1000) + " Second Remaning...";
             if (((onoff_progressBar.Maximum - ProgressValue) / 1000) == 1)   // 1 Second Remaining
