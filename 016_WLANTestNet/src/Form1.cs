@@ -22,7 +22,7 @@ namespace WLANTestNet
 
         private System.ComponentModel.IContainer components;
 
-        private System.Windows.Forms.TabControl About;
+        private System.Windows.Forms.TabControl WLANTAP;
         private System.Windows.Forms.TabPage ConnectAP;
         private System.Windows.Forms.TabPage Status;
 
@@ -107,7 +107,7 @@ namespace WLANTestNet
 
         private void InitializeComponent()
         {
-            this.About = new System.Windows.Forms.TabControl();
+            this.WLANTAP = new System.Windows.Forms.TabControl();
             this.ConnectAP = new System.Windows.Forms.TabPage();
             this.onoff_panel = new System.Windows.Forms.Panel();
             this.remaintime_label1 = new System.Windows.Forms.Label();
@@ -157,7 +157,7 @@ namespace WLANTestNet
             this.button4 = new System.Windows.Forms.Button();
             this.label5 = new System.Windows.Forms.Label();
             this.comboBox1 = new System.Windows.Forms.ComboBox();
-            this.About.SuspendLayout();
+            this.WLANTAP.SuspendLayout();
             this.ConnectAP.SuspendLayout();
             this.onoff_panel.SuspendLayout();
             this.Status.SuspendLayout();
@@ -168,19 +168,19 @@ namespace WLANTestNet
             this.panel3.SuspendLayout();
             this.SuspendLayout();
             // 
-            // About
+            // WLANTAP
             // 
-            this.About.Controls.Add(this.ConnectAP);
-            this.About.Controls.Add(this.Status);
-            this.About.Controls.Add(this.Profile);
-            this.About.Controls.Add(this.tabPage1);
-            this.About.Dock = System.Windows.Forms.DockStyle.Fill;
-            this.About.Location = new System.Drawing.Point(0, 0);
-            this.About.Name = "About";
-            this.About.SelectedIndex = 0;
-            this.About.Size = new System.Drawing.Size(240, 275);
-            this.About.TabIndex = 0;
-            this.About.SelectedIndexChanged += new System.EventHandler(this.WLANTAP_SelectedIndexChanged);
+            this.WLANTAP.Controls.Add(this.ConnectAP);
+            this.WLANTAP.Controls.Add(this.Status);
+            this.WLANTAP.Controls.Add(this.Profile);
+            this.WLANTAP.Controls.Add(this.tabPage1);
+            this.WLANTAP.Dock = System.Windows.Forms.DockStyle.Fill;
+            this.WLANTAP.Location = new System.Drawing.Point(0, 0);
+            this.WLANTAP.Name = "WLANTAP";
+            this.WLANTAP.SelectedIndex = 0;
+            this.WLANTAP.Size = new System.Drawing.Size(240, 275);
+            this.WLANTAP.TabIndex = 0;
+            this.WLANTAP.SelectedIndexChanged += new System.EventHandler(this.WLANTAP_SelectedIndexChanged);
             // 
             // ConnectAP
             // 
@@ -605,11 +605,11 @@ namespace WLANTestNet
             this.AutoScroll = true;
             this.AutoValidate = System.Windows.Forms.AutoValidate.EnablePreventFocusChange;
             this.ClientSize = new System.Drawing.Size(240, 275);
-            this.Controls.Add(this.About);
+            this.Controls.Add(this.WLANTAP);
             this.MinimizeBox = false;
             this.Name = "Form1";
             this.Text = "WLANTestNet";
-            this.About.ResumeLayout(false);
+            this.WLANTAP.ResumeLayout(false);
             this.ConnectAP.ResumeLayout(false);
             this.onoff_panel.ResumeLayout(false);
             this.Status.ResumeLayout(false);
@@ -835,7 +835,7 @@ namespace WLANTestNet
         private void WLANTAP_SelectedIndexChanged(object sender, System.EventArgs e)
         {
 
-            switch (About.SelectedIndex)
+            switch (WLANTAP.SelectedIndex)
             {
                 case 0:
                     timer.Enabled = false;
@@ -1228,7 +1228,7 @@ namespace WLANTestNet
                     Wlan.ConnectAP(ssid);
                     // Moving to the Status tab fires WLANTAP_SelectedIndexChanged, which refreshes
                     // the status and starts the 5 s timer.
-                    this.About.SelectedIndex = 1;
+                    this.WLANTAP.SelectedIndex = 1;
                     return;
                 }
 
@@ -1262,7 +1262,7 @@ namespace WLANTestNet
                         Wlan.ConnectAPEX(ssid, m_password, type, 2);
                     }
 
-                    this.About.SelectedIndex = 1;
+                    this.WLANTAP.SelectedIndex = 1;
                 }
             }
             catch

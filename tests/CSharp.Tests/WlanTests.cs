@@ -86,7 +86,7 @@ namespace Tests
         // and encryption type (index of the dialog's list) through the Password dialog.
         static void Connect(Form1 form, string ssid, string key = null, int typeIndex = 0)
         {
-            Get<TabControl>(form, "About").SelectedIndex = 0;
+            Get<TabControl>(form, "WLANTAP").SelectedIndex = 0;
             Search(form);
             var list = Get<ListView>(form, "listView1");
             list.FocusedItem = list.Items.Cast<ListViewItem>().First(i => i.Text == ssid);
@@ -114,13 +114,13 @@ namespace Tests
                 Assert.False(Get<Button>(form, "Search").Enabled);
                 Assert.Equal("Power ON", Get<Button>(form, "OnOff").Text);
                 Assert.True(Device.Pump(() => !Wlan.GetPowerStatus()));
-                Get<TabControl>(form, "About").SelectedIndex = 1;
+                Get<TabControl>(form, "WLANTAP").SelectedIndex = 1;
                 Assert.Equal("NOT INSERTED", Status(form, "Status"));
 
                 // Clicked again in the last second, it turns the radio back on with a new countdown.
                 Assert.True(Device.Pump(() => Get<Button>(form, "OnOff").Enabled, 10000));
                 Assert.Equal("1 Second Remaning...", Get<Label>(form, "remaintime_label1").Text);
-                Get<TabControl>(form, "About").SelectedIndex = 0;
+                Get<TabControl>(form, "WLANTAP").SelectedIndex = 0;
                 Get<Button>(form, "OnOff").PerformClick();
                 Assert.True(Device.Pump(() => Get<Label>(form, "remaintime_label1").Text == "7 Second Remaning..."));
                 Assert.True(Get<Panel>(form, "onoff_panel").Visible);
@@ -152,7 +152,7 @@ namespace Tests
             try
             {
                 Connect(form, "Lobby5");
-                Assert.Equal(1, Get<TabControl>(form, "About").SelectedIndex);
+                Assert.Equal(1, Get<TabControl>(form, "WLANTAP").SelectedIndex);
                 Assert.Equal("ASSOCIATED", Status(form, "Status"));
                 Assert.Equal("Lobby5", Status(form, "SSID"));
             }
@@ -182,7 +182,7 @@ namespace Tests
             try
             {
                 Assert.True(Wlan.ConnectAP("Yard9"));
-                Get<TabControl>(form, "About").SelectedIndex = 1;
+                Get<TabControl>(form, "WLANTAP").SelectedIndex = 1;
                 Assert.Equal("010.001.002.030", Status(form, "Client IP"));
                 Assert.Equal("00:11:22:33:44:5F", Status(form, "AP Mac"));
                 Assert.Equal("11", Status(form, "Channel"));
@@ -210,7 +210,7 @@ namespace Tests
             {
                 Assert.True(Wlan.ConnectAP("Prof1"));
                 Assert.True(Wlan.ConnectAPEX("Prof2", "abcde", 1, 1));
-                Get<TabControl>(form, "About").SelectedIndex = 2;
+                Get<TabControl>(form, "WLANTAP").SelectedIndex = 2;
                 var profiles = Get<ComboBox>(form, "profiles");
                 Assert.Contains("Prof1", profiles.Items.Cast<string>());
                 Assert.Contains("Prof2", profiles.Items.Cast<string>());
@@ -219,9 +219,9 @@ namespace Tests
                 profiles.SelectedItem = "Prof1";
                 Get<Button>(form, "button1").PerformClick();
                 Assert.Equal("Prof1", Get<Label>(form, "m_active").Text);
-                Get<TabControl>(form, "About").SelectedIndex = 1;
+                Get<TabControl>(form, "WLANTAP").SelectedIndex = 1;
                 Assert.Equal("Prof1", Status(form, "SSID"));
-                Get<TabControl>(form, "About").SelectedIndex = 2;
+                Get<TabControl>(form, "WLANTAP").SelectedIndex = 2;
 
                 profiles.SelectedItem = "Prof1";
                 OnDialog(form, "button2", null);
@@ -242,7 +242,7 @@ namespace Tests
             try
             {
                 Assert.True(Wlan.ConnectAPEX("Exp1", "key-exp1", 3, 2));
-                Get<TabControl>(form, "About").SelectedIndex = 2;
+                Get<TabControl>(form, "WLANTAP").SelectedIndex = 2;
                 var path = Get<TextBox>(form, "m_filepath");
                 var result = Get<Label>(form, "m_result");
 
@@ -276,7 +276,7 @@ namespace Tests
             var form = Open();
             try
             {
-                Get<TabControl>(form, "About").SelectedIndex = 3;
+                Get<TabControl>(form, "WLANTAP").SelectedIndex = 3;
                 Assert.Matches(@"^DLL:\S+ \(\S+\)$", Get<Label>(form, "m_szDLL_version").Text);
                 Assert.Equal("Net DLL:1.0.2 (2014-10-22)", Get<Label>(form, "m_szNetDLL_version").Text);
                 Assert.Equal("APP:1.0.2 (2013-11-26)", Get<Label>(form, "m_szAPP_version").Text);
