@@ -592,8 +592,7 @@ namespace SystemNet
 
         public int GetCpuClock(out IntPtr getclock)
         {
-            int ret = SYSTEM_GetCpuClock(out getclock);
-            return ret;
+            return SYSTEM_GetCpuClock(out getclock);
         }
 
         public bool SetWlan(bool bOn)
@@ -624,8 +623,7 @@ namespace SystemNet
 
         public int GetBatteryLifePercent()
         {
-            int nValue = SYSTEM_GetBatteryLifePercent();
-            return nValue;
+            return SYSTEM_GetBatteryLifePercent();
         }
 
         public string GetSerialNumber()
