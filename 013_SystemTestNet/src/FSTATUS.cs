@@ -227,7 +227,7 @@ namespace SystemTestNet
             StringBuilder pvParam = new StringBuilder(255);
             // Asks for the platform name (SPI_GETPLATFORMTYPE). The trimmed text decides whether
             // the form gets a menu bar.
-            SystemParametersInfo(0x101, 0xff, pvParam, false);
+            SystemParametersInfo(SPI_GETPLATFORMTYPE, 0xff, pvParam, false);
             if ((pvParam.ToString().Trim() == "PocketPC") || (pvParam.ToString().Trim() == "SmartPhone"))
             {
                 // Only PocketPC and SmartPhone platforms get this empty MainMenu. Other CE
