@@ -140,10 +140,9 @@ namespace SystemTestNet
             this.strSerial = this.m_System.GetSerialNumber();
             this.LB_SERIAL.Text = "Serial Number : " + this.strSerial;
             this.strGuid = this.m_System.GetGuid();
-            MODEL_TYPE model_type1 = this.m_DeviceInfo;
             // Only these models label the identifier "GUID". All others, including any model added
             // later, get "UUID" with the same value.
-            if ((((model_type1 == MODEL_TYPE.MODEL_H20) || (model_type1 == MODEL_TYPE.MODEL_H30)) || ((model_type1 == MODEL_TYPE.MODEL_H27) || (model_type1 == MODEL_TYPE.MODEL_POS6102_MOBILE))) || (((model_type1 == MODEL_TYPE.MODEL_H12) || (model_type1 == MODEL_TYPE.MODEL_H11F10)) || (model_type1 == MODEL_TYPE.MODEL_POS6102C)))
+            if ((((this.m_DeviceInfo == MODEL_TYPE.MODEL_H20) || (this.m_DeviceInfo == MODEL_TYPE.MODEL_H30)) || ((this.m_DeviceInfo == MODEL_TYPE.MODEL_H27) || (this.m_DeviceInfo == MODEL_TYPE.MODEL_POS6102_MOBILE))) || (((this.m_DeviceInfo == MODEL_TYPE.MODEL_H12) || (this.m_DeviceInfo == MODEL_TYPE.MODEL_H11F10)) || (this.m_DeviceInfo == MODEL_TYPE.MODEL_POS6102C)))
             {
                 this.LB_GUID.Text = "GUID : " + this.strGuid;
             }
