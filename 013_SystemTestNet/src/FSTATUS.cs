@@ -386,7 +386,7 @@ namespace SystemTestNet
         private Label LB_BT;
         private Label LB_WLAN;
         private Label LB_GUID;
-        private nint nCpuClock;
+        private IntPtr nCpuClock;
         private int nCurClock;
         private string strSerial;
         private string strOSVersion;
