@@ -40,7 +40,7 @@ namespace SystemTestNet
             this.m_strVersion = this.m_System.GetVersionInfo();
             // The SDK version goes on its own line below the system version. The text box is
             // multiline, so both lines show.
-            this.m_strVersion = m_strVersion.ToString() + NETSDK_VERSION;
+            this.m_strVersion = m_strVersion + NETSDK_VERSION;
 
             this.m_DeviceInfo = this.m_System.GetDeviceInfo();
 
@@ -86,7 +86,7 @@ namespace SystemTestNet
             this.TB_INFOMATION = new System.Windows.Forms.TextBox();
             this.SuspendLayout();
             //
-            label1.Font = new System.Drawing.Font("Tahoma", (float)11, FontStyle.Bold);
+            label1.Font = new System.Drawing.Font("Tahoma", 11F, FontStyle.Bold);
             label1.Location = new System.Drawing.Point(58, 13);
             label1.Name = "label1";
             label1.Size = new System.Drawing.Size(122, 18);
