@@ -53,7 +53,7 @@ namespace SystemTestNet
             // 
             // label1
             //
-            this.label1.Font = new System.Drawing.Font("Tahoma", (float)10, FontStyle.Bold);
+            this.label1.Font = new System.Drawing.Font("Tahoma", 10F, FontStyle.Bold);
             this.label1.Location = new System.Drawing.Point(15, 6);
             this.label1.Name = "label1";
             this.label1.Size = new System.Drawing.Size(211, 20);
@@ -62,7 +62,7 @@ namespace SystemTestNet
             //
             // label2
             //
-            this.label2.Font = new System.Drawing.Font("Tahoma", (float)9, FontStyle.Bold);
+            this.label2.Font = new System.Drawing.Font("Tahoma", 9F, FontStyle.Bold);
             this.label2.Location = new System.Drawing.Point(9, 30);
             this.label2.Name = "label2";
             this.label2.Size = new System.Drawing.Size(86, 20);
@@ -99,7 +99,7 @@ namespace SystemTestNet
             //
             // label3
             //
-            this.label3.Font = new System.Drawing.Font("Tahoma", (float)9, FontStyle.Bold);
+            this.label3.Font = new System.Drawing.Font("Tahoma", 9F, FontStyle.Bold);
             this.label3.Location = new System.Drawing.Point(125, 30);
             this.label3.Name = "label3";
             this.label3.Size = new System.Drawing.Size(100, 20);
@@ -117,7 +117,7 @@ namespace SystemTestNet
             //
             // label4
             //
-            this.label4.Font = new System.Drawing.Font("Tahoma", (float)9, FontStyle.Bold);
+            this.label4.Font = new System.Drawing.Font("Tahoma", 9F, FontStyle.Bold);
             this.label4.Location = new System.Drawing.Point(9, 98);
             this.label4.Name = "label4";
             this.label4.Size = new System.Drawing.Size(200, 20);
@@ -157,7 +157,7 @@ namespace SystemTestNet
             //
             // label7
             //
-            this.label7.Font = new System.Drawing.Font("Tahoma", (float)9, FontStyle.Bold);
+            this.label7.Font = new System.Drawing.Font("Tahoma", 9F, FontStyle.Bold);
             this.label7.Location = new System.Drawing.Point(9, 178);
             this.label7.Name = "label7";
             this.label7.Size = new System.Drawing.Size(200, 20);

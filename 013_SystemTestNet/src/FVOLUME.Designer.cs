@@ -78,7 +78,7 @@ namespace SystemTestNet
             //
             // label8
             //
-            this.label8.Font = new System.Drawing.Font("Tahoma", (float)9, FontStyle.Bold);
+            this.label8.Font = new System.Drawing.Font("Tahoma", 9F, FontStyle.Bold);
             this.label8.Location = new System.Drawing.Point(109, 63);
             this.label8.Name = "label8";
             this.label8.Size = new System.Drawing.Size(100, 20);
@@ -86,7 +86,7 @@ namespace SystemTestNet
             // 
             // label7
             //
-            this.label7.Font = new System.Drawing.Font("Tahoma", (float)9, FontStyle.Bold);
+            this.label7.Font = new System.Drawing.Font("Tahoma", 9F, FontStyle.Bold);
             this.label7.Location = new System.Drawing.Point(9, 152);
             this.label7.Name = "label7";
             this.label7.Size = new System.Drawing.Size(86, 20);
@@ -94,7 +94,7 @@ namespace SystemTestNet
             // 
             // label1
             //
-            this.label1.Font = new System.Drawing.Font("Tahoma", (float)10, FontStyle.Bold);
+            this.label1.Font = new System.Drawing.Font("Tahoma", 10F, FontStyle.Bold);
             this.label1.Location = new System.Drawing.Point(15, 36);
             this.label1.Name = "label1";
             this.label1.Size = new System.Drawing.Size(211, 20);
@@ -121,12 +121,12 @@ namespace SystemTestNet
             //
             // label2
             //
-            this.label2.Font = new System.Drawing.Font("Tahoma", (float)9, FontStyle.Bold);
+            this.label2.Font = new System.Drawing.Font("Tahoma", 9F, FontStyle.Bold);
             this.label2.Location = new System.Drawing.Point(9, 63);
             this.label2.Name = "label2";
             this.label2.Size = new System.Drawing.Size(86, 20);
             this.label2.Text = "Volume";
-            this.label3.Font = new System.Drawing.Font("Tahoma", (float)9, FontStyle.Bold);
+            this.label3.Font = new System.Drawing.Font("Tahoma", 9F, FontStyle.Bold);
             this.label3.Location = new System.Drawing.Point(170, 63);
             this.label3.Name = "label3";
             this.label3.Size = new System.Drawing.Size(65, 20);
