@@ -140,10 +140,9 @@ namespace SystemTestNet
             this.strSerial = this.m_System.GetSerialNumber();
             this.LB_SERIAL.Text = "Serial Number : " + this.strSerial;
             this.strGuid = this.m_System.GetGuid();
-            MODEL_TYPE model_type1 = this.m_DeviceInfo;
             // Only these models label the identifier "GUID". All others, including any model added
             // later, get "UUID" with the same value.
-            if ((((model_type1 == MODEL_TYPE.MODEL_H20) || (model_type1 == MODEL_TYPE.MODEL_H30)) || ((model_type1 == MODEL_TYPE.MODEL_H27) || (model_type1 == MODEL_TYPE.MODEL_POS6102_MOBILE))) || (((model_type1 == MODEL_TYPE.MODEL_H12) || (model_type1 == MODEL_TYPE.MODEL_H11F10)) || (model_type1 == MODEL_TYPE.MODEL_POS6102C)))
+            if ((((this.m_DeviceInfo == MODEL_TYPE.MODEL_H20) || (this.m_DeviceInfo == MODEL_TYPE.MODEL_H30)) || ((this.m_DeviceInfo == MODEL_TYPE.MODEL_H27) || (this.m_DeviceInfo == MODEL_TYPE.MODEL_POS6102_MOBILE))) || (((this.m_DeviceInfo == MODEL_TYPE.MODEL_H12) || (this.m_DeviceInfo == MODEL_TYPE.MODEL_H11F10)) || (this.m_DeviceInfo == MODEL_TYPE.MODEL_POS6102C)))
             {
                 this.LB_GUID.Text = "GUID : " + this.strGuid;
             }
@@ -227,7 +226,7 @@ namespace SystemTestNet
             StringBuilder pvParam = new StringBuilder(255);
             // Asks for the platform name (SPI_GETPLATFORMTYPE). The trimmed text decides whether
             // the form gets a menu bar.
-            SystemParametersInfo(0x101, 0xff, pvParam, false);
+            SystemParametersInfo(SPI_GETPLATFORMTYPE, 0xff, pvParam, false);
             if ((pvParam.ToString().Trim() == "PocketPC") || (pvParam.ToString().Trim() == "SmartPhone"))
             {
                 // Only PocketPC and SmartPhone platforms get this empty MainMenu. Other CE
@@ -387,7 +386,7 @@ namespace SystemTestNet
         private Label LB_BT;
         private Label LB_WLAN;
         private Label LB_GUID;
-        private nint nCpuClock;
+        private IntPtr nCpuClock;
         private int nCurClock;
         private string strSerial;
         private string strOSVersion;
