@@ -336,8 +336,8 @@ namespace CamNetTest
             if (m_nCurrentZoom == 0)
             {
                 this.m_Cam.Zoom(m_nCurrentZoom);
-                string nZoomText = this.m_Caption.Zoom[this.m_Caption.m_nZoom[m_nCurrentZoom]];
-                this.button_Zoom.Text = nZoomText;
+                string strZoomText = this.m_Caption.Zoom[this.m_Caption.m_nZoom[m_nCurrentZoom]];
+                this.button_Zoom.Text = strZoomText;
             }
         }
     
@@ -395,14 +395,14 @@ namespace CamNetTest
               StringBuilder strPath = new StringBuilder(260);
               m_Cam.GetCameraOption(out m_CamOption, strPath);
 
-              string nString;
+              string strButton;
               // On M3 the effect button edits white balance instead of the image effect, so the
               // label and the stored index come from nImgbalance there.
               if (m_Model == CamNet.MODEL_TYPE.MODEL_TYPE_M3)
-                nString = "WB: " + m_Caption.Effect[m_CamOption.nImgbalance];
+                strButton = "WB: " + m_Caption.Effect[m_CamOption.nImgbalance];
               else 
-                  nString = "Effect: " + m_Caption.Effect[m_CamOption.nImgEffect];
-              this.button_Effect.Text = nString;
+                  strButton = "Effect: " + m_Caption.Effect[m_CamOption.nImgEffect];
+              this.button_Effect.Text = strButton;
 
 
               // Falls back to index 0 when the stored resolution is not in the caption table.
@@ -419,14 +419,14 @@ namespace CamNetTest
 
 
               }
-              nString = m_Caption.Resolution[m_Caption.m_nResolution[nRes]];
-              this.button_Resolution.Text = nString;
+              strButton = m_Caption.Resolution[m_Caption.m_nResolution[nRes]];
+              this.button_Resolution.Text = strButton;
                
-              nString = "Format: " + m_Caption.Format[m_CamOption.nSaveFormat];
-              this.button_Format.Text = nString;
+              strButton = "Format: " + m_Caption.Format[m_CamOption.nSaveFormat];
+              this.button_Format.Text = strButton;
 
-              nString = "Save: " + m_Caption.SaveType[m_CamOption.nNamePrefix];
-              this.button_Save_Mode.Text = nString;
+              strButton = "Save: " + m_Caption.SaveType[m_CamOption.nNamePrefix];
+              this.button_Save_Mode.Text = strButton;
 
               m_strSavePath = strPath.ToString();
               this.textBox_Save_Path.Text = m_strSavePath;
@@ -458,12 +458,12 @@ namespace CamNetTest
         /// </summary>
         private void button_Effect_Click(object sender, System.EventArgs e)
         {
-            string[] nTmp = m_Caption.Effect;
+            string[] strCaptions = m_Caption.Effect;
             int[] nIndex = m_Caption.m_nEffect;
 
             // As in button_Option_Click, M3 edits white balance and the other models the effect.
             string strButton = (m_Model == CamNet.MODEL_TYPE.MODEL_TYPE_M3) ? "WB: " : "Effect: ";
-            if ( nTmp[nIndex[m_nCurrentEffect++]] == "Incandescent")
+            if ( strCaptions[nIndex[m_nCurrentEffect++]] == "Incandescent")
             {
                 m_nCurrentEffect = 0;
                 strButton += m_Caption.Effect[m_Caption.m_nEffect[m_nCurrentEffect]];
@@ -484,10 +484,10 @@ namespace CamNetTest
         {
             string strButton = "";
 
-            string[] nTmp = m_Caption.Resolution;
+            string[] strCaptions = m_Caption.Resolution;
             int[] nIndex = m_Caption.m_nResolution;
      
-            if (nTmp[nIndex[m_nCurrentResolution++]] == "2560X1920")
+            if (strCaptions[nIndex[m_nCurrentResolution++]] == "2560X1920")
             {
                 m_nCurrentResolution = 0;
                 strButton = m_Caption.Resolution[m_Caption.m_nResolution[m_nCurrentResolution]];
@@ -658,22 +658,22 @@ namespace CamNetTest
                         m_Cam.GetLastSaveFilePath(out CurPath);
                         if (m_bEXIF == true && m_nCurrentFormat == (int)CamNet.Cam.OUT_FORMAT.TYPE_JPG)
                         { 
-                            int nGenti = CurPath.Length;     // 검사위치
+                            int nNullPos = CurPath.Length;     // 검사위치
 
                             //유니코드에서 반드시 필요한 NULL값의 위치를 저장한다.
                             for (int i = 0; i < CurPath.Length; i++)
                             {
-                                // If no NUL is found nGenti stays at the length and the whole
+                                // If no NUL is found nNullPos stays at the length and the whole
                                 // path is kept.
                                 if (CurPath[i] == '\0')
                                 {
-                                    nGenti = i;
+                                    nNullPos = i;
                                     break;
                                 }
                             }
 
                             // 앞에서 부터 저장된 파일경로명을 끝부분(NULL)까지 SubString한다.
-                            CurPath = CurPath.Substring(0, nGenti);
+                            CurPath = CurPath.Substring(0, nNullPos);
                             
                             // 데이터 담을 구조체
                             CamNet.Cam.ExifInfo exifInfo = new CamNet.Cam.ExifInfo();
