@@ -681,8 +681,8 @@ namespace CamNetTest
                             // The file name is the last backslash-separated part, e.g. "\Flash
                             // Disk\Pic\a.jpg" gives "a.jpg".
                             char[] delimiter = new char[] { '\\' };
-                            string[] split = CurPath.ToString().Split(delimiter);
-                            string filePath = CurPath.ToString();
+                            string[] split = CurPath.Split(delimiter);
+                            string filePath = CurPath;
                             string fileName = split[split.Length - 1];
 
                             exifInfo.TitleName = fileName;
