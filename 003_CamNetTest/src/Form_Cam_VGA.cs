@@ -34,7 +34,7 @@ namespace CamNetTest
         /// Starts at 1 before any options are read; button_Option_Click overwrites it from the
         /// saved camera options, and the capture handler compares it against TYPE_JPG.
         /// </summary>
-        private int m_nCurrentFormat = 1;
+        private int m_nCurrentFormat = (int)CamNet.Cam.OUT_FORMAT.TYPE_JPG;
         private int m_nCurrentSave = 0;
 
         private bool m_bOpen = false;
@@ -446,7 +446,7 @@ namespace CamNetTest
 
               // With the name prefix value 0 the path box is disabled; button_Save_Mode_Click
               // toggles the same enable state.
-              if (m_nCurrentSave == 0)
+              if (m_nCurrentSave == (int)CamNet.Cam.SAVE_PREFIX.PREFIX_ENABLE)
                   this.textBox_Save_Path.Enabled = false;
 
           this.OptionVisible(true);
