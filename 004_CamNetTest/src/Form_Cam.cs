@@ -526,9 +526,9 @@ namespace CamNetTest
 				}
 				strPath = strPath.Substring( 0, nPos);
 
-				bool bCond1 = strPath.EndsWith( ".jpg" );
-				bool bCond2 = strPath.EndsWith( ".JPG" );
-				if( bCond1 || bCond2)
+				bool bLowerJpg = strPath.EndsWith( ".jpg" );
+				bool bUpperJpg = strPath.EndsWith( ".JPG" );
+				if( bLowerJpg || bUpperJpg)
 				{
 					//ExifInfor 설정.
 					Cam.ExifInfo exifinfor = new Cam.ExifInfo();
