@@ -810,13 +810,13 @@ namespace CamNetTest
 				m_dwBackupCameraKey = (int)Rkey.GetValue("RightUpKey", 0);
 				m_dwBackupScannerKey = (int)Rkey.GetValue("RightDownKey", 0);
 			
-				Rkey.SetValue( "RightUpKey", (int)(2) );
-				Rkey.SetValue( "RightDownKey", (int)(3) );
+				Rkey.SetValue( "RightUpKey", 2 );
+				Rkey.SetValue( "RightDownKey", 3 );
 			}
 			else
 			{
-				Rkey.SetValue( "RightUpKey", (int)(m_dwBackupCameraKey) );
-				Rkey.SetValue( "RightDownKey", (int)(m_dwBackupScannerKey) );
+				Rkey.SetValue( "RightUpKey", m_dwBackupCameraKey );
+				Rkey.SetValue( "RightDownKey", m_dwBackupScannerKey );
 			}
 			Rkey.Close();
 		}
@@ -824,8 +824,8 @@ namespace CamNetTest
         private	void SaveRegCamOption()
 		{
 			RegistryKey Rkey = Registry.CurrentUser.CreateSubKey( @"Software\Microsoft\Pictures\Camera\USER" );
-			Rkey.SetValue("AutoPreview",(int)(m_bAutoInit?1:0));
-			Rkey.SetValue("ViewAfterCapturing",(int)(m_bEnableViewer?1:0));
+			Rkey.SetValue("AutoPreview",m_bAutoInit?1:0);
+			Rkey.SetValue("ViewAfterCapturing",m_bEnableViewer?1:0);
 
 			Rkey.Close();
 		}

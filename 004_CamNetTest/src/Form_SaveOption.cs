@@ -349,7 +349,7 @@ namespace CamNetTest
 
 			// Item order must match the quality values: 0 low, 1 normal, 2 high. A value outside
 			// 0–2 throws here.
-			comboBox_Compression.SelectedIndex = (int)m_Cam.GetQuality();
+			comboBox_Compression.SelectedIndex = m_Cam.GetQuality();
 
 			// Initialize Save Mode combo
 			comboBox_SaveMode.Items.Insert(0, "Date Mode");
