@@ -324,19 +324,19 @@ namespace CamNetTest
 		/// </summary>
 		private void Form_SaveOption_Load(object sender, System.EventArgs e)
 		{
-			StringBuilder wString = new StringBuilder();
-			StringBuilder nString = new StringBuilder();
+			StringBuilder strDllVersion = new StringBuilder();
+			StringBuilder strReleaseDate = new StringBuilder();
 
 			// Display Version
 			String szNetDLLDate;
 			String szNetDLLRevision;
 
-			m_Cam.GetVersion(wString, nString, new StringBuilder());
+			m_Cam.GetVersion(strDllVersion, strReleaseDate, new StringBuilder());
 
 			m_szAPP_version.Text = "APP:" + APPVERSION + " (" + APPRELEASE + ")";
 			m_Cam.GetNetVersion(out szNetDLLDate, out szNetDLLRevision);
 			m_szNetDLL_version.Text = "Net DLL:" + szNetDLLDate + " (" + szNetDLLRevision + ")";
-			m_szDLL_version.Text = "DLL:" + wString + " (" + nString + ")";
+			m_szDLL_version.Text = "DLL:" + strDllVersion + " (" + strReleaseDate + ")";
 
 			// Display Save Folder and Name
 			textBox_SaveFolder.Text = m_strSaveFilePath;
