@@ -324,19 +324,19 @@ namespace CamNetTest
 		/// </summary>
 		private void Form_SaveOption_Load(object sender, System.EventArgs e)
 		{
-			StringBuilder wString = new StringBuilder();
-			StringBuilder nString = new StringBuilder();
+			StringBuilder strDllVersion = new StringBuilder();
+			StringBuilder strReleaseDate = new StringBuilder();
 
 			// Display Version
 			String szNetDLLDate;
 			String szNetDLLRevision;
 
-			m_Cam.GetVersion(wString, nString, new StringBuilder());
+			m_Cam.GetVersion(strDllVersion, strReleaseDate, new StringBuilder());
 
 			m_szAPP_version.Text = "APP:" + APPVERSION + " (" + APPRELEASE + ")";
 			m_Cam.GetNetVersion(out szNetDLLDate, out szNetDLLRevision);
 			m_szNetDLL_version.Text = "Net DLL:" + szNetDLLDate + " (" + szNetDLLRevision + ")";
-			m_szDLL_version.Text = "DLL:" + wString + " (" + nString + ")";
+			m_szDLL_version.Text = "DLL:" + strDllVersion + " (" + strReleaseDate + ")";
 
 			// Display Save Folder and Name
 			textBox_SaveFolder.Text = m_strSaveFilePath;
@@ -349,7 +349,7 @@ namespace CamNetTest
 
 			// Item order must match the quality values: 0 low, 1 normal, 2 high. A value outside
 			// 0–2 throws here.
-			comboBox_Compression.SelectedIndex = (int)m_Cam.GetQuality();
+			comboBox_Compression.SelectedIndex = m_Cam.GetQuality();
 
 			// Initialize Save Mode combo
 			comboBox_SaveMode.Items.Insert(0, "Date Mode");
