@@ -16,7 +16,7 @@ namespace SystemTestNet
         /// Guard for the change handlers, as in FVOLUME: 0 while the constructor loads the
         /// controls, so nothing is written back; 1 once setup ends.
         /// </summary>
-        private int nIndex;
+        private int nSetupDone;
 
         /// <summary>
         /// Loads the backlight level (BACKLIGHTLEVEL codes, 0..8) and the four time-outs. A
@@ -26,7 +26,7 @@ namespace SystemTestNet
         {
             InitializeComponent();
 
-            this.nIndex = 0;
+            this.nSetupDone = 0;
             this.m_System = new SystemNet.SystemNet();
 
             this.TB_BACKLIGHTLEVEL.Value = this.m_System.GetBacklightlevel();
@@ -41,7 +41,7 @@ namespace SystemTestNet
             this.CB_PWEXTERNAL.SelectedIndex = Array.IndexOf(nTimeOut, this.m_System.GetPowerTimeOut((int)SystemNet.POWERTYPE.EXTERNAL_POWER));
 
             // From here on, changes are written to the device.
-            this.nIndex = 1;
+            this.nSetupDone = 1;
         }
 
         private void BN_BACKLIGHTON_Click(object sender, EventArgs e)
@@ -56,7 +56,7 @@ namespace SystemTestNet
 
         private void TB_BACKLIGHTLEVEL_ValueChanged(object sender, EventArgs e)
         {
-            if (this.nIndex == 1)
+            if (this.nSetupDone == 1)
             {
                 this.m_System.SetBacklightlevel(this.TB_BACKLIGHTLEVEL.Value);
             }
@@ -87,7 +87,7 @@ namespace SystemTestNet
         /// </summary>
         private void SetBackLightTimeOut(SystemNet.POWERTYPE PowerType, int nItem)
         {
-            if (this.nIndex == 1 && nItem >= 0)
+            if (this.nSetupDone == 1 && nItem >= 0)
             {
                 this.m_System.SetBackLightTimeOut((int)PowerType, nTimeOut[nItem] != 0, nTimeOut[nItem]);
             }
@@ -95,7 +95,7 @@ namespace SystemTestNet
 
         private void SetPowerTimeOut(SystemNet.POWERTYPE PowerType, int nItem)
         {
-            if (this.nIndex == 1 && nItem >= 0)
+            if (this.nSetupDone == 1 && nItem >= 0)
             {
                 this.m_System.SetPowerTimeOut((int)PowerType, nTimeOut[nItem]);
             }

@@ -17,7 +17,7 @@ namespace SystemTestNet
         /// so the ValueChanged events raised by setting TrackBar.Value there write nothing back to
         /// the device. It becomes 1 once setup ends.
         /// </summary>
-        private int nIndex;
+        private int nSetupDone;
         private SystemNet.MODEL_TYPE m_DeviceInfo;
 
         /// <summary>
@@ -28,7 +28,7 @@ namespace SystemTestNet
         {
             InitializeComponent();
 
-            this.nIndex = 0;
+            this.nSetupDone = 0;
             this.m_System = new SystemNet.SystemNet();
             this.m_DeviceInfo = this.m_System.GetDeviceInfo();
 
@@ -137,7 +137,7 @@ namespace SystemTestNet
 			#endregion
 
 			// From here on, slider changes are written to the device.
-			this.nIndex = 1;
+			this.nSetupDone = 1;
         }
 
 
@@ -199,7 +199,7 @@ namespace SystemTestNet
         /// </summary>
         private void TB_MAINVOLUME_ValueChanged(object sender, EventArgs e)
         {
-            if (this.nIndex == 1)
+            if (this.nSetupDone == 1)
             {
                 int nValue = this.TB_MAINVOLUME.Value;
                 if (this.m_DeviceInfo == SystemNet.MODEL_TYPE.MODEL_MC45_9MM ||
@@ -317,7 +317,7 @@ namespace SystemTestNet
         /// </summary>
         private void TB_PHONEVOLUME_ValueChanged(object sender, EventArgs e)
         {
-            if (this.nIndex == 1)
+            if (this.nSetupDone == 1)
             {
                 int nValue = this.TB_PHONEVOLUME.Value;
                 if (this.m_DeviceInfo == SystemNet.MODEL_TYPE.MODEL_MC45_9MM ||
